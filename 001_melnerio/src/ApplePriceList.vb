@@ -1,0 +1,81 @@
+Imports System.Xml
+
+Public Class ApplePriceList
+    Private mXmlDoc As XmlDocument
+    Public XmlFile As String
+
+    ''' <summary>
+    ''' xml实例化
+    ''' </summary>
+    ''' <param name="File">xml文件路径</param>
+    ''' <remarks></remarks>
+    Public Sub New(ByVal File As String)
+        mXmlDoc = New XmlDocument
+        ' No resolver, so DTDs and external entities are not fetched while loading.
+        mXmlDoc.XmlResolver = Nothing
+        XmlFile = File
+        mXmlDoc.Load(XmlFile)
+    End Sub
+   
+    Public Sub New()
+        mXmlDoc = New XmlDocument
+        mXmlDoc.XmlResolver = Nothing
+    End Sub
+
+
+    ''' <summary>
+    ''' 新建一个xml文件
+    ''' </summary>
+    ''' <param name="fil"></param>
+    ''' <param name="root"></param>
+    ''' <remarks></remarks>
+    Public Sub app_xmlfile_add(ByVal fil As String, ByVal root As String)
+        ' Any error is swallowed and the caller is not told.
+        Try
+            Dim xmlwrit As New Xml.XmlTextWriter(fil, System.Text.Encoding.UTF8)
+            xmlwrit.WriteStartDocument()
+            xmlwrit.WriteStartElement(root)
+            xmlwrit.WriteEndElement()
+            xmlwrit.WriteEndDocument()
+            xmlwrit.Flush()
+            xmlwrit.Close()
+
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 新建一个节点,及节点里的子节点
+    ''' </summary>
+    ''' <param name="fil">Xml文件全路径</param>
+    ''' <param name="rot">节点</param>
+    ''' <param name="nodlst">追加子节点</param>
+    ''' <remarks></remarks>
+    Public Sub app_xmlelm_nodadd(ByVal fil As String, ByVal rot As String, ByVal nodlst() As String)
+        Try
+            Dim XmlDoc As New Xml.XmlDocument() '创建了对象
+            XmlDoc.XmlResolver = Nothing
+            XmlDoc.Load(fil)
+            Dim xmlelmt As Xml.XmlElement
+            Dim XmlSelectSingleNode As Xml.XmlNode
+            ' rot is an XPath expression. With no match this is Nothing and the first append
+            ' throws.
+            XmlSelectSingleNode = XmlDoc.SelectSingleNode(rot)
+            Dim nodelist() As String
+            For i As Integer = 0 To nodlst.Length - 1
+                ' Each entry splits on spaces: "price 12" becomes <price>12</price>. Words after a
+                ' second space are dropped, and an entry with no space throws.
+                nodelist = (Split(nodlst(i), " "))
+                xmlelmt = CType(XmlDoc.CreateElement(nodelist(0)), Xml.XmlElement)
+                xmlelmt.InnerText = nodelist(1)
+                XmlSelectSingleNode.AppendChild(xmlelmt)
+            Next
+
+            ' Saving happens only after every entry is appended, so any failure leaves the file
+            ' unchanged.
+            XmlDoc.Save(fil)
+
+        Catch
+        End Try
+    End Sub
+End Class
