@@ -78,4 +78,27 @@ Public Class ApplePriceList
         Catch
         End Try
     End Sub
+
+    ''' <summary>
+    ''' 读取xml文件到给定的文档
+    ''' </summary>
+    ''' <param name="doc">要加载的文档</param>
+    ''' <param name="fil">xml文件路径</param>
+    ''' <remarks></remarks>
+    Public Sub lodx(ByVal doc As XmlDocument, ByVal fil As String)
+        doc.XmlResolver = Nothing
+        doc.Load(fil)
+    End Sub
+
+    ''' <summary>
+    ''' 修改一个节点的文本并保存到XmlFile
+    ''' </summary>
+    ''' <param name="root">根节点</param>
+    ''' <param name="element">要修改的子节点</param>
+    ''' <param name="text">新的文本</param>
+    ''' <remarks></remarks>
+    Public Sub SaveXmlElement(ByVal root As String, ByVal element As String, ByVal text As String)
+        mXmlDoc.SelectSingleNode(root & "/" & element).InnerText = text
+        mXmlDoc.Save(XmlFile)
+    End Sub
 End Class

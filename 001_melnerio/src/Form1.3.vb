@@ -8,7 +8,7 @@ Partial Public Class Form1
     ''' registry. The outer Try swallows every exception, so a failure part-way leaves the form
     ''' partly filled and the rest of the steps unrun, with no message.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
 
@@ -28,7 +28,7 @@ Partial Public Class Form1
             ' A stored library is used only if the file exists and its extension compares equal to
             ' ".rpk". Otherwise the bundled general library is the fallback.
             If File.Exists(kjx) AndAlso Path.GetExtension(kjx) = ".rpk" Then
-                Me.listcad.Text = kjx
+                Me.dekComboBox.Text = kjx
                 Dim xml As New XmlDocument
                 xml.Load(kjx)
                 Dim root As XmlElement = CType(xml.SelectSingleNode("appleku"), XmlElement)
@@ -36,21 +36,21 @@ Partial Public Class Form1
                 ' The fallback branch leaves lbcadx unchanged.
                 Me.lbcadx.Text = root.Attributes.GetNamedItem("name").InnerText
             ElseIf File.Exists(strfilepath & "库文件\红苹果通用库.rpk") Then
-                Me.listcad.Text = strfilepath & "库文件\红苹果通用库.rpk"
+                Me.dekComboBox.Text = strfilepath & "库文件\红苹果通用库.rpk"
                 ' Writes the fallback path back into the kxz setting. The Save below persists it,
                 ' so the next start takes the first branch.
                 xmlkk.SelectSingleNode("applestart/kxz").InnerText = strfilepath & "库文件\红苹果通用库.rpk"
             Else
                 ' With neither file present, the library box is left empty.
-                Me.listcad.Text = ""
+                Me.dekComboBox.Text = ""
             End If
 
-            Me.lbzjm.Text = koxiang
+            Me.rjbtTextBox.Text = koxiang
             Me.Text = koxiang & "-启动程序"
-            Dim jxig As String = hjqxx(Me, strfilepath, "模板A.xls", "封面A", "21", "1")
+            Dim jxig As String = excelvalue(strfilepath, "模板A.xls", "封面A", "21", "1")
 
             ' Removes the "编制单位:" label so only the unit name remains in the text box.
-            Me.tbzbdw.Text = Replace(jxig, "编制单位:", "")
+            Me.gsmcTextBox.Text = Replace(jxig, "编制单位:", "")
 
             Dim qdlx, qdzc As Integer
             qdlx = 0

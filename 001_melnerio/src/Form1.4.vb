@@ -10,7 +10,7 @@ Partial Public Class Form1
     ''' 成本分析: builds the profit analysis workbook from a chosen .rap file, a scratch cost list and
     ''' the selected library.
     ''' </summary>
-    Private Sub cbfx_Click(sender As Object, e As EventArgs) '成本分析
+    Private Sub cbfx_Click(sender As Object, e As EventArgs) Handles cbfxButton.Click '成本分析
 
         Try
             Dim fc, fu, f As String
@@ -42,7 +42,7 @@ Partial Public Class Form1
             Dim fl As String
             Dim zhdj As String
 
-            fc = Application.StartupPath
+            fc = System.Windows.Forms.Application.StartupPath
             ' Paths are built by plain concatenation, so the folder must end with a backslash.
             If Strings.Right(fc, 1) <> "\" Then fc = fc & "\"
             '从此文档中汇总人工费、材料费、机械费
@@ -62,7 +62,7 @@ Partial Public Class Form1
             If f <> "" Then
                 Dim a As Integer = 0
                 ' The percentages are fixed steps at 0, 30, 65 and 90, not measured progress.
-                Me.cbfx.Text = "导EXCEL   " & a & "%"
+                Me.cbfxButton.Text = "导EXCEL   " & a & "%"
                 fu = Path.GetDirectoryName(f)
                 If Strings.Right(fu, 1) <> "\" Then fu = fu & "\"
                 Dim mbr0 As XmlDocument = New XmlDocument
@@ -76,7 +76,7 @@ Partial Public Class Form1
                 Dim appst0 As XmlNode = appst2.SelectSingleNode("appleku")
 
                 Dim xmlcbfxls As ApplePriceList = New ApplePriceList
-                xmlcbfxls.创建(fc & "apple_cbfx_ls.xml", "applecb")
+                xmlcbfxls.app_xmlfile_add(fc & "apple_cbfx_ls.xml", "applecb")
 
                 Dim xmlcb As XmlDocument = New XmlDocument
                 xmlcb.Load(fc & "apple_cbfx_ls.xml")
@@ -111,7 +111,7 @@ Partial Public Class Form1
 
                                     Else
                                         Try
-                                            zx = EvaluateExpression(Replace(fas.Attributes("z4").InnerText, "=", ""))
+                                            zx = Evaluator.Eval(Replace(fas.Attributes("z4").InnerText, "=", ""))
                                         Catch ex As Exception
                                             zx = "0.0"
                                         End Try
@@ -174,7 +174,7 @@ Partial Public Class Form1
 
                                 Else
                                     Try
-                                        zx = EvaluateExpression(Replace(fas.Attributes("z4").InnerText, "=", ""))
+                                        zx = Evaluator.Eval(Replace(fas.Attributes("z4").InnerText, "=", ""))
                                     Catch ex As Exception
                                         zx = "0.0"
                                     End Try
@@ -220,7 +220,7 @@ Partial Public Class Form1
                     End If 'end 定额
                 Next
                 a = 30
-                Me.cbfx.Text = "导EXCEL   " & a & "%"
+                Me.cbfxButton.Text = "导EXCEL   " & a & "%"
                 gcrg = New XmlDocument
                 Using excelApp As NetOffice.ExcelApi.Application = New NetOffice.ExcelApi.Application()
 
@@ -413,7 +413,7 @@ Partial Public Class Form1
                     ' attributes.
                     xmlcb.Save(fc & "apple_cbfx_ls.xml")
                     a = 65
-                    Me.cbfx.Text = "导EXCEL   " & a & "%"
+                    Me.cbfxButton.Text = "导EXCEL   " & a & "%"
                     ws.Cells(3, 2).Value = gcys
                     ws.Cells(2, 2).Value = xmysmc
 
@@ -512,7 +512,7 @@ Partial Public Class Form1
 
                     End If
                     a = 90
-                    Me.cbfx.Text = "导EXCEL   " & a & "%"
+                    Me.cbfxButton.Text = "导EXCEL   " & a & "%"
                     ' The closing row sums every row from 7 down. E is profit / (cost + profit),
                     ' so C 800 and D 200 give 0.2.
                     i = i + 1
@@ -537,7 +537,7 @@ Partial Public Class Form1
         Finally
             ' This runs on every path, including cancel and failure, and restores the button
             ' label.
-            Me.cbfx.Text = "导出EXCEL成本分析表--->"
+            Me.cbfxButton.Text = "导出EXCEL成本分析表--->"
         End Try
 
     End Sub

@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Try
             Dim path_app As String = System.Windows.Forms.Application.StartupPath
             ' StartupPath may come back without a trailing backslash, so one is added before file
@@ -17,7 +17,18 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    ''' <summary>
+    ''' Starts the AutoCAD version chosen in the list. Form1_Load put its acad.exe in FileList at
+    ''' the same index.
+    ''' </summary>
+    Private Sub qdButton_Click(sender As Object, e As EventArgs) Handles qdButton.Click
+        Try
+            System.Diagnostics.Process.Start(FileList(cbleixing.SelectedIndex))
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim path_old As String
         Dim result As System.Windows.Forms.DialogResult
         Try
@@ -57,12 +68,12 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub xg_Click(sender As Object, e As EventArgs)
+    Private Sub xg_Click(sender As Object, e As EventArgs) Handles xgButton.Click
         ' The button toggles. When the box is enabled, a click saves the name and locks the box.
         ' Otherwise the click only unlocks the box for editing.
-        If gsmc.Enabled Then
-            xg.Text = "公司名称修改"
-            gsmc.Enabled = False
+        If gsmcTextBox.Enabled Then
+            xgButton.Text = "公司名称修改"
+            gsmcTextBox.Enabled = False
             Try
                 Dim xjsb As NetOffice.ExcelApi.Workbook
                 Dim xjsd As NetOffice.ExcelApi.Workbook
@@ -83,18 +94,18 @@ Partial Public Class Form1
 
                     ' Cell (1, 1) is A1 on the quote sheet. Each template must contain these sheet
                     ' names, or the write throws and no later workbook is saved.
-                    xjsa.Worksheets("报价").Cells(1, 1).Value = gsmc.Text
+                    xjsa.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
                     ' Cell (21, 1) is A21. It gets the "编制单位:" prefix, so entering X stores
                     ' "编制单位:X".
-                    xjsa.Worksheets("封面A").Cells(21, 1).Value = "编制单位:" & gsmc.Text
-                    xjsb.Worksheets("报价").Cells(1, 1).Value = gsmc.Text
-                    xjsb.Worksheets("封面B").Cells(21, 1).Value = "编制单位:" & gsmc.Text
-                    xjsc.Worksheets("报价").Cells(1, 1).Value = gsmc.Text
-                    xjsc.Worksheets("封面C").Cells(21, 1).Value = "编制单位:" & gsmc.Text
-                    xjsd.Worksheets("报价").Cells(1, 1).Value = gsmc.Text
-                    xjsd.Worksheets("封面D").Cells(21, 1).Value = "编制单位:" & gsmc.Text
-                    xjse.Worksheets("报价").Cells(1, 1).Value = gsmc.Text
-                    xjse.Worksheets("封面E").Cells(21, 1).Value = "编制单位:" & gsmc.Text
+                    xjsa.Worksheets("封面A").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                    xjsb.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                    xjsb.Worksheets("封面B").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                    xjsc.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                    xjsc.Worksheets("封面C").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                    xjsd.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                    xjsd.Worksheets("封面D").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                    xjse.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                    xjse.Worksheets("封面E").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
 
                     xjsa.Save()
                     xjsb.Save()
@@ -117,24 +128,24 @@ Partial Public Class Form1
             Catch ex As Exception
             End Try
         Else
-            xg.Text = "保存公司名称"
-            gsmc.Enabled = True
+            xgButton.Text = "保存公司名称"
+            gsmcTextBox.Enabled = True
         End If
     End Sub
 
-    Private Sub rjbtxs_Click(sender As Object, e As EventArgs)
+    Private Sub rjbtxs_Click(sender As Object, e As EventArgs) Handles rjbtxsButton.Click
         Dim xmlApp As ApplePriceList
         ' This uses the same toggle as the company name. The title is stored as element zjmxx
         ' under applestart, and entering X gives the title "X-启动程序".
-        If ComboBox4.Enabled Then
-            rjbtxs.Text = "软件标头显示"
-            ComboBox4.Enabled = False
+        If rjbtTextBox.Enabled Then
+            rjbtxsButton.Text = "软件标头显示"
+            rjbtTextBox.Enabled = False
             xmlApp = New ApplePriceList(strfilepath & "applestart.xml")
-            xmlApp.SaveXmlElement("applestart", "zjmxx", ComboBox4.Text)
-            Me.Text = ComboBox4.Text & "-启动程序"
+            xmlApp.SaveXmlElement("applestart", "zjmxx", rjbtTextBox.Text)
+            Me.Text = rjbtTextBox.Text & "-启动程序"
         Else
-            rjbtxs.Text = "保存标头名称"
-            ComboBox4.Enabled = True
+            rjbtxsButton.Text = "保存标头名称"
+            rjbtTextBox.Enabled = True
         End If
     End Sub
 

@@ -6,10 +6,10 @@ Partial Public Class Form1
     ''' Converts the workbook named in ek into a .rpk library beside it, with one element per item
     ''' sheet and one for the 综合取费 sheet. Any exception is swallowed and the label is reset.
     ''' </summary>
-    Private Sub exlzk_Click(sender As Object, e As EventArgs)
+    Private Sub exlzk_Click(sender As Object, e As EventArgs) Handles exlzkButton.Click
         Try
             Dim daima As String
-            daima = ek.Text
+            daima = ekTextBox.Text
             ' Only an existing .xls or .xlsx file is converted. Any other input does nothing
             ' except reset the label.
             If System.IO.File.Exists(daima) = True And (System.IO.Path.GetExtension(daima) = ".xls" OrElse System.IO.Path.GetExtension(daima) = ".xlsx") Then
@@ -20,7 +20,7 @@ Partial Public Class Form1
                 Dim xdd As System.Xml.XmlNode
                 ' Load below reads this same path back, so the file named here is the one that is
                 ' filled and saved.
-                Call xe.writexml(mulu & System.IO.Path.GetFileNameWithoutExtension(daima) & ".rpk", "appleku")
+                Call xe.app_xmlfile_add(mulu & System.IO.Path.GetFileNameWithoutExtension(daima) & ".rpk", "appleku")
                 Dim xd As New System.Xml.XmlDocument
                 ' No external DTDs or entities are resolved while loading.
                 xd.XmlResolver = Nothing
@@ -41,7 +41,7 @@ Partial Public Class Form1
                         workbook = ApplicationEx.Workbooks.Open(daima)
                         y2 = 2
                         si = 0
-                        bb.Text = "EXCEL转苹果库     " & CStr(si) & "%"
+                        groupBoxBb.Text = "EXCEL转苹果库     " & CStr(si) & "%"
                         ' Progress step per item sheet, leaving one sheet for 综合取费. For example, 5
                         ' sheets give Fix(98 / 4) = 24 per sheet. 100% is set only after saving.
                         sj = CInt(Fix(98 / (workbook.Worksheets.Count - 1)))
@@ -129,7 +129,7 @@ Partial Public Class Form1
                                 ' The next sheet starts again at row 2.
                                 y2 = 2
                                 si = si + sj
-                                bb.Text = "EXCEL转苹果库     " & CStr(si) & "%"
+                                groupBoxBb.Text = "EXCEL转苹果库     " & CStr(si) & "%"
                                 xdd.AppendChild(xel)
                             Else
                                 worksheet = workbook.Sheets("综合取费")
@@ -155,8 +155,8 @@ Partial Public Class Form1
                         Next
                         ' Nothing is saved unless every sheet was processed without an exception.
                         xd.Save(mulu & System.IO.Path.GetFileNameWithoutExtension(daima) & ".rpk")
-                        bb.Text = "EXCEL转苹果库     " & "100%"
-                        bb.Text = "EXCEL转苹果库"
+                        groupBoxBb.Text = "EXCEL转苹果库     " & "100%"
+                        groupBoxBb.Text = "EXCEL转苹果库"
                         workbook.Close()
                         workbook.Dispose()
                         ApplicationEx.Quit()
@@ -166,7 +166,7 @@ Partial Public Class Form1
         Catch ex As Exception
         Finally
             ' Runs on success, on error and on invalid input.
-            bb.Text = "EXCEL单价库表转苹果rpk库"
+            groupBoxBb.Text = "EXCEL单价库表转苹果rpk库"
         End Try
     End Sub
 End Class

@@ -4,9 +4,9 @@ Imports System.Xml
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub kzexl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub kzexl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kzexlButton.Click
         Try
-            Dim f As String = ke.Text
+            Dim f As String = keTextBox.Text
             ' The extension check is case-sensitive, so only ".rpk" in lower case is
             ' converted.
             If f <> "" And Path.GetExtension(f) = ".rpk" Then
@@ -22,7 +22,7 @@ Partial Public Class Form1
                 Dim mappkuDoc As New XmlDocument
                 xtab.lodx(mappkuDoc, f)
                 Dim nu As Integer = 0
-                aa.Text = "苹果库转EXCEL     " & nu.ToString & "%"
+                groupBoxAa.Text = "苹果库转EXCEL     " & nu.ToString & "%"
                 Dim exApp As New NetOffice.ExcelApi.Application
                 Try
                     exApp.Visible = True
@@ -111,7 +111,7 @@ Partial Public Class Form1
 
                                 ' Each category adds 7 to the shown percentage.
                                 nu += 7
-                                aa.Text = "苹果库转EXCEL     " & nu.ToString & "%"
+                                groupBoxAa.Text = "苹果库转EXCEL     " & nu.ToString & "%"
                             Else
                                 ' Fee items fill the template's existing sheet rather than a
                                 ' new one.
@@ -136,8 +136,8 @@ Partial Public Class Form1
                                 xligbp.Cells.Range("A" & 2 & ":A" & (nodeCount + 1)).MergeCells = True
                             End If
                         Next
-                        aa.Text = "苹果库转EXCEL     " & "100%"
-                        aa.Text = "苹果库转EXCEL"
+                        groupBoxAa.Text = "苹果库转EXCEL     " & "100%"
+                        groupBoxAa.Text = "苹果库转EXCEL"
                         ' The template sheet is removed only after every category has been
                         ' copied from it. DisplayAlerts being False stops Excel from asking
                         ' for confirmation.
@@ -152,10 +152,10 @@ Partial Public Class Form1
         Catch ex As Exception
         Finally
             ' The caption is restored whether the conversion succeeded or not.
-            aa.Text = "红苹果单价库（.rpk）转化为EXCEL单价库表"
+            groupBoxAa.Text = "红苹果单价库（.rpk）转化为EXCEL单价库表"
         End Try
     End Sub
-    Private Sub bt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt1Button.Click
         Dim filepath As String = ""
         Try
             OpenFileDialog1.InitialDirectory = "D:\"
@@ -166,12 +166,12 @@ Partial Public Class Form1
             OpenFileDialog1.FileName = ""
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim goodPath As String = OpenFileDialog1.FileName
-                ke.Text = goodPath
+                keTextBox.Text = goodPath
             End If
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub bt2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt2Button.Click
         Dim filepath As String = ""
         Try
             OpenFileDialog1.InitialDirectory = "D:\"
@@ -181,12 +181,12 @@ Partial Public Class Form1
             OpenFileDialog1.FileName = ""
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim goodPath As String = OpenFileDialog1.FileName
-                ek.Text = goodPath
+                ekTextBox.Text = goodPath
             End If
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstActionButton.Click
         Try
             System.Diagnostics.Process.Start(strfilepath & "库文件")
         Catch ex As Exception

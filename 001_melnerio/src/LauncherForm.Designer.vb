@@ -1,5 +1,21 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class LauncherForm
     Inherits System.Windows.Forms.Form
+
+    'Form 重写 Dispose，以清理组件列表。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows 窗体设计器所必需的
+    Private components As System.ComponentModel.IContainer
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
@@ -1209,7 +1225,7 @@ Partial Class LauncherForm
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
         Me.dwt.DefaultCellStyle = DataGridViewCellStyle2
-        Me.dwt.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
+        Me.dwt.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnKeystrokeOrF2
         Me.dwt.EnableHeadersVisualStyles = False
         Me.dwt.GridColor = System.Drawing.SystemColors.ButtonFace
         Me.dwt.ImeMode = System.Windows.Forms.ImeMode.NoControl
@@ -1294,4 +1310,14 @@ Partial Class LauncherForm
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents tx As System.Windows.Forms.ComboBox
+    Friend WithEvents LaunchButton As System.Windows.Forms.Button
+    Friend WithEvents NavTree As System.Windows.Forms.TreeView
+    Friend WithEvents gp As System.Windows.Forms.GroupBox
+    Friend WithEvents dwt As System.Windows.Forms.DataGridView
+    Friend WithEvents NameColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PathColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents RunColumn As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents IconList As System.Windows.Forms.ImageList
 End Class

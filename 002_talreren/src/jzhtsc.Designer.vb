@@ -272,7 +272,7 @@ Partial Class jzhtsc
         DataGridViewCellStyle12.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle12.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
         Me.fkjddwg.DefaultCellStyle = DataGridViewCellStyle12
-        Me.fkjddwg.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
+        Me.fkjddwg.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnKeystrokeOrF2
         Me.fkjddwg.EnableHeadersVisualStyles = False
         Me.fkjddwg.GridColor = System.Drawing.SystemColors.ButtonFace
         Me.fkjddwg.ImeMode = System.Windows.Forms.ImeMode.NoControl

@@ -382,7 +382,7 @@ Public Class jzhtsc
         End If
 
         Try
-            isp = isopen(path & "合同模板.doc")
+            isp = System.IO.File.Exists(path & "合同模板.doc") AndAlso isopen(path & "合同模板.doc")
             If isp = False Then
 
                 If System.IO.File.Exists(path & "合同模板.doc") = False Then
