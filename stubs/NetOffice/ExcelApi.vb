@@ -179,7 +179,7 @@ Namespace NetOffice.ExcelApi
         Public ReadOnly Property Cells(Optional ByVal RowIndex As Object = Nothing, Optional ByVal ColumnIndex As Object = Nothing) As Range
             Get
                 If RowIndex Is Nothing Then
-                    Dim version = If(TypeOf Workbook.Book Is NPOI.HSSF.UserModel.HSSFWorkbook, NPOI.SS.SpreadsheetVersion.EXCEL97, NPOI.SS.SpreadsheetVersion.EXCEL2007)
+                    Dim version = Workbook.Book.SpreadsheetVersion
                     Return New Range(Me, 1, 1, version.MaxRows, version.MaxColumns)
                 End If
                 Return New Range(Me, CInt(RowIndex), CInt(ColumnIndex), CInt(RowIndex), CInt(ColumnIndex))
@@ -267,7 +267,7 @@ Namespace NetOffice.ExcelApi
                 Dim text = TryCast(value, String)
                 Dim number As Double
                 For Each cell In Cells()
-                    If value Is Nothing OrElse text = "" Then
+                    If value Is Nothing OrElse "".Equals(text) Then
                         cell.SetCellType(CellType.Blank)
                     ElseIf text Is Nothing Then
                         If TypeOf value Is Boolean Then cell.SetCellValue(CBool(value)) Else cell.SetCellValue(CDbl(value))
@@ -400,7 +400,7 @@ Namespace NetOffice.ExcelApi
 
         Friend Sub SetStyle(ByVal name As String, ByVal value As Object)
             For Each cell In Cells()
-                CellUtil.SetCellStyleProperty(cell, Worksheet.Workbook.Book, name, value)
+                CellUtil.SetCellStyleProperty(cell, name, value)
             Next
         End Sub
 
@@ -447,11 +447,10 @@ Namespace NetOffice.ExcelApi
                 Dim book = range.Worksheet.Workbook.Book
                 For Each cell In range.Cells()
                     Dim plain = cell.CellStyle.GetFont(book)
-                    Dim weight = CShort(If(CBool(value), FontBoldWeight.Bold, FontBoldWeight.Normal))
-                    Dim found = book.FindFont(weight, plain.Color, CShort(plain.FontHeight), plain.FontName, plain.IsItalic, plain.IsStrikeout, plain.TypeOffset, plain.Underline)
+                    Dim found = book.FindFont(CBool(value), plain.Color, CShort(plain.FontHeight), plain.FontName, plain.IsItalic, plain.IsStrikeout, plain.TypeOffset, plain.Underline)
                     If found Is Nothing Then
                         found = book.CreateFont()
-                        found.Boldweight = weight
+                        found.IsBold = CBool(value)
                         found.Color = plain.Color
                         found.FontHeight = plain.FontHeight
                         found.FontName = plain.FontName
@@ -460,7 +459,7 @@ Namespace NetOffice.ExcelApi
                         found.TypeOffset = plain.TypeOffset
                         found.Underline = plain.Underline
                     End If
-                    CellUtil.SetFont(cell, book, found)
+                    CellUtil.SetFont(cell, found)
                 Next
             End Set
         End Property
