@@ -93,7 +93,7 @@ Namespace NetOffice.ExcelApi
             End Get
         End Property
 
-        ''' <summary>Calculates a formula cell against the workbook as it stands now.</summary>
+        ''' <summary>A cell's value, or a formula's result against the workbook as it stands now; Nothing when blank.</summary>
         Friend Function Calculate(ByVal cell As ICell) As CellValue
             evaluator.ClearAllCachedResultValues()
             Return evaluator.Evaluate(cell)
@@ -238,28 +238,16 @@ Namespace NetOffice.ExcelApi
         Public Property Value As Object
             Get
                 Dim cell = Worksheet.Sheet.GetRow(Row1 - 1)?.GetCell(Column1 - 1)
-                If cell Is Nothing Then Return Nothing
-                Select Case cell.CellType
+                Dim result = If(cell Is Nothing, Nothing, Worksheet.Workbook.Calculate(cell))
+                Select Case result?.CellType
                     Case CellType.Numeric
-                        Return cell.NumericCellValue
+                        Return result.NumberValue
                     Case CellType.String
-                        Return cell.StringCellValue
+                        Return result.StringValue
                     Case CellType.Boolean
-                        Return cell.BooleanCellValue
+                        Return result.BooleanValue
                     Case CellType.Error
-                        Return ErrorValue(cell.ErrorCellValue)
-                    Case CellType.Formula
-                        Dim result = Worksheet.Workbook.Calculate(cell)
-                        Select Case result.CellType
-                            Case CellType.Numeric
-                                Return result.NumberValue
-                            Case CellType.String
-                                Return result.StringValue
-                            Case CellType.Boolean
-                                Return result.BooleanValue
-                            Case CellType.Error
-                                Return ErrorValue(result.ErrorValue)
-                        End Select
+                        Return ErrorValue(result.ErrorValue)
                 End Select
                 Return Nothing
             End Get
