@@ -89,7 +89,7 @@ Namespace NetOffice.ExcelApi
 
         Public ReadOnly Property Sheets As Sheets
             Get
-                Return New Sheets(Me)
+                Return Worksheets
             End Get
         End Property
 
