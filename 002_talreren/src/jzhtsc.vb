@@ -490,7 +490,7 @@ Public Class jzhtsc
                 excelapp.ActiveWindow.ActivePane.View.SeekView =
                        NetOffice.WordApi.Enums.WdSeekView.wdSeekCurrentPageHeader
                 excelapp.Selection.Find.Execute("XXXXX装饰设计有限公司")
-                excelapp.Selection.Text = gsmc.Text
+                excelapp.Selection.Text = ym.Text
                 excelapp.ActiveWindow.ActivePane.View.SeekView =
                        NetOffice.WordApi.Enums.WdSeekView.wdSeekMainDocument
 

@@ -105,6 +105,7 @@ Public Class ContractTests
         If Elsewhere(Me) Then Return
         Dim form = Shown(New jzhtsc())
         form.gsmc.Text = "明远装饰有限公司"
+        form.ym.Text = "明远装饰 设计中心"
         form.gzmc.Text = "滨江花园装修工程"
         form.khxm.Text = "王先生"
         form.gcdz.Text = "滨江路8号"
@@ -116,7 +117,7 @@ Public Class ContractTests
         form.htbclj.Text = Path.Combine(NewFolder(), "合同.doc")
         Assert.Empty(Click(form.qd))
         Dim contract = File.ReadAllLines(form.htbclj.Text)
-        Assert.Equal("明远装饰有限公司", contract(0))
+        Assert.Equal("明远装饰 设计中心", contract(0))
         Assert.Contains("合同编号：" & form.htbh.Text, contract)
         Assert.Contains("发包方（甲方）：王先生", contract)
         Assert.Contains("承包方（乙方）：明远装饰有限公司", contract)
