@@ -148,6 +148,7 @@ Partial Public Class Form1
                                     xe1.AppendChild(xitem)
                                     y2 = y2 + 1
                                 Next
+                                y2 = 2
                                 ' Appended at whatever position the fees sheet has in the
                                 ' workbook.
                                 xdd.AppendChild(xe1)

@@ -139,8 +139,13 @@ Namespace NetOffice.ExcelApi
             End Get
         End Property
 
+        ''' <summary>As in Excel, the new sheet goes before the active sheet and becomes the active one.</summary>
         Public Function Add() As Worksheet
-            Return New Worksheet(workbook, workbook.Book.CreateSheet())
+            Dim active = workbook.Book.ActiveSheetIndex
+            Dim sheet = workbook.Book.CreateSheet()
+            workbook.Book.SetSheetOrder(sheet.SheetName, active)
+            workbook.Book.SetActiveSheet(active)
+            Return New Worksheet(workbook, sheet)
         End Function
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator

@@ -3,15 +3,15 @@ Imports NPOI.SS.UserModel
 
 ''' <summary>The start-up window's workbook jobs, M3, M8 and M9 of JOBS.md, and the rules they rest on.</summary>
 Public Class WorkbookTests
-    ''' <summary>A price workbook as a user keeps one: item sheets with each group merged down column A, then the fee sheet.</summary>
-    Private Shared Function PriceWorkbook(Optional ByVal cost As Double = 9) As String
+    ''' <summary>A price workbook as a user keeps one: item sheets with each group merged down column A, then the fee sheet, or that first.</summary>
+    Private Shared Function PriceWorkbook(Optional ByVal cost As Double = 9, Optional ByVal feesFirst As Boolean = False) As String
         Dim file = Path.Combine(NewFolder(), "明远单价.xls")
-        Workbook(file,
-                 {"基础工程", "A2", "墙面/乳胶漆", "A2:A3", Nothing, "B2", "A001", "C2", "墙面乳胶漆", "D2", "m2", "E2", 0, "F2", 12.3456, "G2", 15, "H2", 3, "I2", 0.25,
+        Dim items As Object() = {"基础工程", "A2", "墙面/乳胶漆", "A2:A3", Nothing, "B2", "A001", "C2", "墙面乳胶漆", "D2", "m2", "E2", 0, "F2", 12.3456, "G2", 15, "H2", 3, "I2", 0.25,
                   "J2", cost, "K2", 11.5, "L2", 2, "M2", "一底两面", "B3", "A002", "C3", "墙面贴砖", "D3", "m2", "E3", 0.05, "F3", 35, "G3", 8, "H3", 6, "I3", 0.2,
-                  "J3", 28, "K3", 6, "L3", 5, "A4", "顶面", "B4", "B001", "C4", "石膏板吊顶", "D4", "m2", "E4", 0, "F4", 40, "G4", 55, "H4", 10, "I4", 0.3, "J4", 30, "K4", 38, "L4", 7},
-                 {"综合取费", "A2", "取费", "A2:A3", Nothing, "B2", "F001", "C2", "管理费", "D2", "一*0.05", "E2", 0.5, "F2", "直接费的5%",
-                  "B3", "F002", "C3", "税金", "D3", "(一+二+三)*0.0341", "E3", 0})
+                  "J3", 28, "K3", 6, "L3", 5, "A4", "顶面", "B4", "B001", "C4", "石膏板吊顶", "D4", "m2", "E4", 0, "F4", 40, "G4", 55, "H4", 10, "I4", 0.3, "J4", 30, "K4", 38, "L4", 7}
+        Dim fees As Object() = {"综合取费", "A2", "取费", "A2:A3", Nothing, "B2", "F001", "C2", "管理费", "D2", "一*0.05", "E2", 0.5, "F2", "直接费的5%",
+                  "B3", "F002", "C3", "税金", "D3", "(一+二+三)*0.0341", "E3", 0}
+        If feesFirst Then Workbook(file, fees, items) Else Workbook(file, items, fees)
         Return file
     End Function
 
@@ -101,6 +101,12 @@ Public Class WorkbookTests
         Assert.Equal({Nothing, "顶面"}, {library.<基础工程>.<A002>.@mlm, library.<基础工程>.<B001>.@mlm})
         Assert.Equal({"管理费", "一*0.05", "0.5", "取费"}, Attributes(library.<综合取费>.<F001>.Single(), "mc", "gs", "lrbfb", "mlm"))
         Assert.Equal({"税金", "(一+二+三)*0.0341", "0", Nothing}, Attributes(library.<综合取费>.<F002>.Single(), "mc", "gs", "lrbfb", "mlm"))
+        ' A fee sheet before the item sheets leaves them read from row 2 all the same.
+        form.ekTextBox.Text = PriceWorkbook(feesFirst:=True)
+        Click(form.exlzkButton)
+        library = XElement.Load(Path.ChangeExtension(form.ekTextBox.Text, ".rpk"))
+        Assert.Equal({"综合取费", "基础工程"}, library.Elements().Select(Function(sheet) sheet.Name.LocalName))
+        Assert.Equal({"A001", "A002", "B001"}, library.<基础工程>.Elements().Select(Function(item) item.Name.LocalName))
     End Sub
 
     <Fact>
@@ -128,7 +134,8 @@ Public Class WorkbookTests
         Click(form.kzexlButton)
         Assert.Equal("红苹果单价库（.rpk）转化为EXCEL单价库表", form.groupBoxAa.Text)
         Dim book = ReadBook(Path.ChangeExtension(library, ".xls"))
-        Assert.Equal({"综合取费", "基础工程", "主材"}, Enumerable.Range(0, book.NumberOfSheets).Select(Function(i) book.GetSheetName(i)))
+        ' Each new sheet goes before the one added last, as in Excel, and the fee sheet stays last.
+        Assert.Equal({"主材", "基础工程", "综合取费"}, Enumerable.Range(0, book.NumberOfSheets).Select(Function(i) book.GetSheetName(i)))
         Dim items = book.GetSheet("基础工程")
         Assert.Equal("编号", items.GetRow(0).GetCell(1).StringCellValue)
         Assert.True(items.GetRow(0).GetCell(1).CellStyle.GetFont(book).IsBold)
@@ -141,6 +148,13 @@ Public Class WorkbookTests
         Assert.Equal({"取费", "F001", "管理费", "一*0.05"}, Enumerable.Range(0, 4).Select(Function(column) fees.GetRow(1).GetCell(column).StringCellValue))
         Assert.Equal({0.5, 0}, {fees.GetRow(1).GetCell(4).NumericCellValue, fees.GetRow(2).GetCell(4).NumericCellValue})
         Assert.Equal("A2:A3", fees.GetMergedRegion(0).FormatAsString())
+        ' Converted back, the workbook gives the library again, whole.
+        Dim prices = Function(rpk As XElement) rpk.Elements().OrderBy(Function(category) category.Name.LocalName).SelectMany(
+            Function(category) category.Elements().Select(Function(item) String.Join(" ", {category.Name.LocalName, item.Name.LocalName, item.@mc, item.@rg, item.@cl, item.@fl}))).ToArray()
+        Dim before = prices(XElement.Load(library))
+        form.ekTextBox.Text = Path.ChangeExtension(library, ".xls")
+        Click(form.exlzkButton)
+        Assert.Equal(before, prices(XElement.Load(library)))
     End Sub
 
     <Fact>
