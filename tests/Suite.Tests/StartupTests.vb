@@ -58,18 +58,15 @@ Public Class StartupTests
     Public Sub Backup_copies_the_libraries_and_templates_into_the_chosen_folder()
         If Elsewhere(Me) Then Return
         RegisterAcad()
-        For Each plugIn In {"苹果词库", "图库管理", "图框"}
-            Directory.CreateDirectory(Path.Combine(Folder, plugIn))
-            File.WriteAllText(Path.Combine(Folder, plugIn, "a.xml"), "<a/>")
-        Next
-        File.WriteAllText(Path.Combine(Folder, "applekjj.xml"), "<a/>")
-        File.WriteAllText(Path.Combine(Folder, "apple_cal_gcl.xml"), "<a/>")
         Dim chosen = NewFolder()
         Click(Shown(New Form1()).Button1, chosen)
         Dim backup = Path.Combine(chosen, "红苹果模板备份")
-        For Each copied In {"库文件/红苹果通用库.rpk", "苹果词库/a.xml", "图库管理/a.xml", "图框/a.xml", "apple-fkfs.ini", "apple.ico", "合同模板.doc",
+        For Each copied In {"苹果词库", "图库管理", "图框"}
+            Assert.True(Directory.Exists(Path.Combine(backup, copied)), copied)
+        Next
+        For Each copied In {"库文件/红苹果通用库.rpk", "apple-fkfs.ini", "apple.ico", "合同模板.doc",
                             "模板A.xls", "模板B.xls", "模板C.xls", "模板D.xls", "模板E.xls", "applekjj.xml", "apple_cal_gcl.xml"}
-            Assert.True(File.Exists(Path.Combine(backup, copied)), copied)
+            Assert.Equal(File.ReadAllBytes(Path.Combine(Folder, copied)), File.ReadAllBytes(Path.Combine(backup, copied)))
         Next
     End Sub
 
