@@ -32,8 +32,7 @@ Namespace NetOffice.ExcelApi
             Dim book As New Workbook(Me, reference.Groups(1).Value & reference.Groups(2).Value)
             Dim sheet = book.Book.GetSheet(reference.Groups(3).Value)
             If sheet Is Nothing Then Return Range.ErrorValue(FormulaError.REF.Code)
-            Dim row = CInt(reference.Groups(4).Value), column = CInt(reference.Groups(5).Value)
-            Dim value = New Range(New Worksheet(book, sheet), row, column, row, column).Value
+            Dim value = New Worksheet(book, sheet).Cells(reference.Groups(4).Value, reference.Groups(5).Value).Value
             Return If(value, 0.0)
         End Function
 
