@@ -30,18 +30,15 @@ Public Class ApplePriceList
     ''' <param name="root"></param>
     ''' <remarks></remarks>
     Public Sub app_xmlfile_add(ByVal fil As String, ByVal root As String)
-        ' Any error is swallowed and the caller is not told.
-        Try
-            Dim xmlwrit As New Xml.XmlTextWriter(fil, System.Text.Encoding.UTF8)
+        ' An error reaches the caller, and the file is closed either way.
+        Using xmlwrit As New Xml.XmlTextWriter(fil, System.Text.Encoding.UTF8)
             xmlwrit.WriteStartDocument()
             xmlwrit.WriteStartElement(root)
             xmlwrit.WriteEndElement()
             xmlwrit.WriteEndDocument()
             xmlwrit.Flush()
             xmlwrit.Close()
-
-        Catch
-        End Try
+        End Using
     End Sub
 
     ''' <summary>
@@ -52,31 +49,27 @@ Public Class ApplePriceList
     ''' <param name="nodlst">追加子节点</param>
     ''' <remarks></remarks>
     Public Sub app_xmlelm_nodadd(ByVal fil As String, ByVal rot As String, ByVal nodlst() As String)
-        Try
-            Dim XmlDoc As New Xml.XmlDocument() '创建了对象
-            XmlDoc.XmlResolver = Nothing
-            XmlDoc.Load(fil)
-            Dim xmlelmt As Xml.XmlElement
-            Dim XmlSelectSingleNode As Xml.XmlNode
-            ' rot is an XPath expression. With no match this is Nothing and the first append
-            ' throws.
-            XmlSelectSingleNode = XmlDoc.SelectSingleNode(rot)
-            Dim nodelist() As String
-            For i As Integer = 0 To nodlst.Length - 1
-                ' Each entry splits on spaces: "price 12" becomes <price>12</price>. Words after a
-                ' second space are dropped, and an entry with no space throws.
-                nodelist = (Split(nodlst(i), " "))
-                xmlelmt = CType(XmlDoc.CreateElement(nodelist(0)), Xml.XmlElement)
-                xmlelmt.InnerText = nodelist(1)
-                XmlSelectSingleNode.AppendChild(xmlelmt)
-            Next
+        Dim XmlDoc As New Xml.XmlDocument() '创建了对象
+        XmlDoc.XmlResolver = Nothing
+        XmlDoc.Load(fil)
+        Dim xmlelmt As Xml.XmlElement
+        Dim XmlSelectSingleNode As Xml.XmlNode
+        ' rot is an XPath expression. With no match this is Nothing and the first append
+        ' throws.
+        XmlSelectSingleNode = XmlDoc.SelectSingleNode(rot)
+        Dim nodelist() As String
+        For i As Integer = 0 To nodlst.Length - 1
+            ' Each entry splits on spaces: "price 12" becomes <price>12</price>. Words after a
+            ' second space are dropped, and an entry with no space throws.
+            nodelist = (Split(nodlst(i), " "))
+            xmlelmt = CType(XmlDoc.CreateElement(nodelist(0)), Xml.XmlElement)
+            xmlelmt.InnerText = nodelist(1)
+            XmlSelectSingleNode.AppendChild(xmlelmt)
+        Next
 
-            ' Saving happens only after every entry is appended, so any failure leaves the file
-            ' unchanged.
-            XmlDoc.Save(fil)
-
-        Catch
-        End Try
+        ' Saving happens only after every entry is appended, so any failure leaves the file
+        ' unchanged and reaches the caller.
+        XmlDoc.Save(fil)
     End Sub
 
     ''' <summary>

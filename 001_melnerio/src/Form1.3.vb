@@ -5,8 +5,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Fills the start-up window from applestart.xml, then lists every AutoCAD version found in the
-    ''' registry. The outer Try swallows every exception, so a failure part-way leaves the form
-    ''' partly filled and the rest of the steps unrun, with no message.
+    ''' registry. A failure part-way is shown in a message and leaves the form partly filled and
+    ''' the rest of the steps unrun.
     ''' </summary>
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -85,10 +85,10 @@ Partial Public Class Form1
             ' Each block probes one release and language. The 804 keys are Simplified Chinese
             ' installs and the 409 keys are English ones, matching the labels added. If the key is
             ' absent, OpenSubKey returns Nothing and GetValue throws. The empty Catch then skips
-            ' that version. Opening with write access under LocalMachine can also be refused, and
-            ' that version is skipped the same way.
+            ' that version. The keys are opened read-only, so a user without administrator rights
+            ' is not refused.
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.0\ACAD-B001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.0\ACAD-B001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -115,7 +115,7 @@ Partial Public Class Form1
             Try
                 ' Each block repeats the same steps; only the registry path and the label differ.
                 ' The block order here sets the order of the list.
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.0\ACAD-B001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.0\ACAD-B001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -133,7 +133,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.1\ACAD-D001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.1\ACAD-D001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -151,7 +151,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.1\ACAD-D001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R19.1\ACAD-D001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -169,7 +169,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.0\ACAD-E001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.0\ACAD-E001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -187,7 +187,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.0\ACAD-E001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.0\ACAD-E001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -205,7 +205,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.1\ACAD-F001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.1\ACAD-F001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -223,7 +223,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.1\ACAD-F001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R20.1\ACAD-F001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -241,7 +241,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R21.0\ACAD-0001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R21.0\ACAD-0001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -259,7 +259,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R21.0\ACAD-0001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R21.0\ACAD-0001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -277,7 +277,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R22.0\ACAD-1001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R22.0\ACAD-1001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -295,7 +295,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R22.0\ACAD-1001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R22.0\ACAD-1001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -313,7 +313,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.0\ACAD-2001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.0\ACAD-2001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -331,7 +331,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.0\ACAD-2001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.0\ACAD-2001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -349,7 +349,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.1\ACAD-3001:804\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.1\ACAD-3001:804\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -367,7 +367,7 @@ Partial Public Class Form1
             End Try
 
             Try
-                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.1\ACAD-3001:409\MiniDump", True)
+                keyd = key.OpenSubKey("Software\Autodesk\AutoCAD\R23.1\ACAD-3001:409\MiniDump", False)
                 Dim lujin As String
                 If Not IsNothing(keyd.GetValue("SendAppPath")) Then
                     lujin = CStr(keyd.GetValue("SendAppPath"))
@@ -399,6 +399,7 @@ Partial Public Class Form1
             End If
 
         Catch e1 As System.Exception
+            MsgBox(e1.Message)
         End Try
 
     End Sub

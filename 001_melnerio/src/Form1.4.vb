@@ -232,82 +232,36 @@ Partial Public Class Form1
 
                     excelApp.Visible = True '设置EXCEL可见
                     excelApp.DisplayAlerts = False
-                    ' Excel is shown but locked against input while cells are written.
-                    ' DisplayAlerts is off so no prompt stops the run.
+                    ' Excel is shown but locked against input while cells are written, and
+                    ' unlocked when the export ends, however it ends. DisplayAlerts is off so no
+                    ' prompt stops the run.
                     excelApp.Interactive = False '屏蔽Excel操作
-                    excelApp.ActiveWindow.WindowState = XlWindowState.xlMaximized
-                    ' The template must contain these three sheet names, or the export ends here.
-                    ws = wb.Worksheets("综合分析")
-                    ws_jc = wb.Worksheets("基础分析")
-                    ws_zc = wb.Worksheets("主材分析")
-                    ' Data rows begin at row 7 on both detail sheets, counter + 6.
-                    sheetdm = 0
-                    sheetdmm = 0
-                    ' Rows are placed by consuming the scratch list. Each pass takes the first cb
-                    ' element that still has b10, writes one row, then strips attributes so the
-                    ' element drops out of the next selection. The loop ends only when every
-                    ' element has been stripped.
-                    ea = appcb.SelectNodes("*[@b10]")
-                    em = "0"
-                    Do While ea.Count > 0
-                        bdgc = ea(0)
-                        syf = bdgc.Attributes("b10").InnerText
-                        ' Unmatched items are never merged. Only this one element is stripped, so
-                        ' each gets its own row with a plain quantity.
-                        If syf = "?" OrElse syf.Trim = "" Then
-                            wsc = ws_jc
-                            sheetdm = sheetdm + 1
-                            wsc.Cells(sheetdm + 6, 1).Value = sheetdm
-                            wsc.Cells(sheetdm + 6, 2).Value = bdgc.Attributes("b1").InnerText
-                            wsc.Cells(sheetdm + 6, 3).Value = bdgc.Attributes("b2").InnerText
-                            wsc.Cells(sheetdm + 6, 4).Value = bdgc.Attributes("b3").InnerText
-                            wsc.Cells(sheetdm + 6, 5).Value = bdgc.Attributes("b4").InnerText
-                            wsc.Cells(sheetdm + 6, 6).Value = bdgc.Attributes("b7").InnerText
-                            wsc.Cells(sheetdm + 6, 7).Value = bdgc.Attributes("b5").InnerText
-                            wsc.Cells(sheetdm + 6, 8).Value = bdgc.Attributes("b8").InnerText
-                            wsc.Cells(sheetdm + 6, 9).Value = bdgc.Attributes("b6").InnerText
-                            wsc.Cells(sheetdm + 6, 10).Value = bdgc.Attributes("b9").InnerText
-                            ' K is quantity times (prices minus costs), the profit. L is quantity
-                            ' times costs.
-                            wsc.Cells(sheetdm + 6, 11).Value = "=C" & sheetdm + 6 & "*(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 & "-F" & sheetdm + 6 & "-H" & sheetdm + 6 & "-J" & sheetdm + 6 & ")"
-                            wsc.Cells(sheetdm + 6, 12).Value = "=C" & sheetdm + 6 & "*(F" & sheetdm + 6 & "+H" & sheetdm + 6 & "+J" & sheetdm + 6 & ")"
-                            ' M is the unit margin (prices - costs) / prices. With E 100, G 50, F
-                            ' 70 and H 40 it is 40/150, about 0.27.
-                            wsc.Cells(sheetdm + 6, 13).Value = "=(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 &
-                            "-F" & sheetdm + 6 & "-H" & sheetdm + 6 & "-J" & sheetdm + 6 & ")/(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 & ")"
-                            ' The formula result is read straight back, so Excel must have
-                            ' calculated the cell by now. Four bands follow: 0.3 and up, 0.2 to
-                            ' 0.3, 0.1 to 0.2, and below 0.1.
-                            hg = wsc.Cells(sheetdm + 6, 13).Value
-
-                            If hg >= 0.3 Then
-                                wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 3
-                            ElseIf hg < 0.3 And hg >= 0.2 Then
-                                wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 7
-                            ElseIf hg < 0.2 And hg >= 0.1 Then
-                                wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 33
-                            ElseIf hg < 0.1 Then
-                                wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 4
-                            End If
-                            wsc.Cells(sheetdm + 6, 14).Value = "正常数据!"
-                            wsc.Cells(sheetdm + 6, 15).Value = syf
-                            ' Unmatched rows are flagged in column 14 so their costs can be
-                            ' entered by hand.
-                            wsc.Cells(sheetdm + 6, 14).Value = "注意，此行成本模板里不包含，生成的数据无法确定成本，请手工输入数据!"
-                            wsc.Cells(sheetdm + 6, 14).Interior.ColorIndex = 3
-                            wsc.Cells(sheetdm + 6, 15).Value = bdgc.Attributes("b10").InnerText
-                            bdgc.Attributes.RemoveAll()
-
-                        Else
-
-                            ' A library key containing 主材 sends the item to the 主材分析 sheet, which
-                            ' keeps its own row counter.
-                            If InStr(syf, "主材") = 0 Then
+                    Try
+                        excelApp.ActiveWindow.WindowState = XlWindowState.xlMaximized
+                        ' The template must contain these three sheet names, or the export ends here.
+                        ws = wb.Worksheets("综合分析")
+                        ws_jc = wb.Worksheets("基础分析")
+                        ws_zc = wb.Worksheets("主材分析")
+                        ' Data rows begin at row 7 on both detail sheets, counter + 6.
+                        sheetdm = 0
+                        sheetdmm = 0
+                        ' Rows are placed by consuming the scratch list. Each pass takes the first cb
+                        ' element that still has b10, writes one row, then strips attributes so the
+                        ' element drops out of the next selection. The loop ends only when every
+                        ' element has been stripped.
+                        ea = appcb.SelectNodes("*[@b10]")
+                        em = "0"
+                        Do While ea.Count > 0
+                            bdgc = ea(0)
+                            syf = bdgc.Attributes("b10").InnerText
+                            ' Unmatched items are never merged. Only this one element is stripped, so
+                            ' each gets its own row with a plain quantity.
+                            If syf = "?" OrElse syf.Trim = "" Then
                                 wsc = ws_jc
                                 sheetdm = sheetdm + 1
                                 wsc.Cells(sheetdm + 6, 1).Value = sheetdm
                                 wsc.Cells(sheetdm + 6, 2).Value = bdgc.Attributes("b1").InnerText
-                                wsc.Cells(sheetdm + 6, 3).Value = "="
+                                wsc.Cells(sheetdm + 6, 3).Value = bdgc.Attributes("b2").InnerText
                                 wsc.Cells(sheetdm + 6, 4).Value = bdgc.Attributes("b3").InnerText
                                 wsc.Cells(sheetdm + 6, 5).Value = bdgc.Attributes("b4").InnerText
                                 wsc.Cells(sheetdm + 6, 6).Value = bdgc.Attributes("b7").InnerText
@@ -315,11 +269,19 @@ Partial Public Class Form1
                                 wsc.Cells(sheetdm + 6, 8).Value = bdgc.Attributes("b8").InnerText
                                 wsc.Cells(sheetdm + 6, 9).Value = bdgc.Attributes("b6").InnerText
                                 wsc.Cells(sheetdm + 6, 10).Value = bdgc.Attributes("b9").InnerText
+                                ' K is quantity times (prices minus costs), the profit. L is quantity
+                                ' times costs.
                                 wsc.Cells(sheetdm + 6, 11).Value = "=C" & sheetdm + 6 & "*(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 & "-F" & sheetdm + 6 & "-H" & sheetdm + 6 & "-J" & sheetdm + 6 & ")"
                                 wsc.Cells(sheetdm + 6, 12).Value = "=C" & sheetdm + 6 & "*(F" & sheetdm + 6 & "+H" & sheetdm + 6 & "+J" & sheetdm + 6 & ")"
+                                ' M is the unit margin (prices - costs) / prices. With E 100, G 50, F
+                                ' 70 and H 40 it is 40/150, about 0.27.
                                 wsc.Cells(sheetdm + 6, 13).Value = "=(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 &
                                 "-F" & sheetdm + 6 & "-H" & sheetdm + 6 & "-J" & sheetdm + 6 & ")/(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 & ")"
+                                ' The formula result is read straight back, so Excel must have
+                                ' calculated the cell by now. Four bands follow: 0.3 and up, 0.2 to
+                                ' 0.3, 0.1 to 0.2, and below 0.1.
                                 hg = wsc.Cells(sheetdm + 6, 13).Value
+
                                 If hg >= 0.3 Then
                                     wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 3
                                 ElseIf hg < 0.3 And hg >= 0.2 Then
@@ -329,211 +291,255 @@ Partial Public Class Form1
                                 ElseIf hg < 0.1 Then
                                     wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 4
                                 End If
-
-                                wsc.Cells(sheetdm + 6, 14).Value = bdgc.InnerText
+                                wsc.Cells(sheetdm + 6, 14).Value = "正常数据!"
                                 wsc.Cells(sheetdm + 6, 15).Value = syf
-                                ' This selection also returns the current element, so its own
-                                ' quantity is the first term. Every item sharing the same library
-                                ' key is merged into this one row. syf must not contain a single
-                                ' quote, since it sits inside a quoted XPath literal.
-                                ea = appcb.SelectNodes("*[@b10='" & syf & "']")
-                                zre = ""
-                                For Each xmythfz In ea
+                                ' Unmatched rows are flagged in column 14 so their costs can be
+                                ' entered by hand.
+                                wsc.Cells(sheetdm + 6, 14).Value = "注意，此行成本模板里不包含，生成的数据无法确定成本，请手工输入数据!"
+                                wsc.Cells(sheetdm + 6, 14).Interior.ColorIndex = 3
+                                wsc.Cells(sheetdm + 6, 15).Value = bdgc.Attributes("b10").InnerText
+                                bdgc.Attributes.RemoveAll()
 
-                                    If zre <> "" Then
-                                        mys = xmythfz.Attributes("b2").InnerText
-                                        zre = zre & "+" & mys.ToString
-                                    Else
-                                        mys = xmythfz.Attributes("b2").InnerText
-                                        zre = mys.ToString
+                            Else
+
+                                ' A library key containing 主材 sends the item to the 主材分析 sheet, which
+                                ' keeps its own row counter.
+                                If InStr(syf, "主材") = 0 Then
+                                    wsc = ws_jc
+                                    sheetdm = sheetdm + 1
+                                    wsc.Cells(sheetdm + 6, 1).Value = sheetdm
+                                    wsc.Cells(sheetdm + 6, 2).Value = bdgc.Attributes("b1").InnerText
+                                    wsc.Cells(sheetdm + 6, 3).Value = "=0"
+                                    wsc.Cells(sheetdm + 6, 4).Value = bdgc.Attributes("b3").InnerText
+                                    wsc.Cells(sheetdm + 6, 5).Value = bdgc.Attributes("b4").InnerText
+                                    wsc.Cells(sheetdm + 6, 6).Value = bdgc.Attributes("b7").InnerText
+                                    wsc.Cells(sheetdm + 6, 7).Value = bdgc.Attributes("b5").InnerText
+                                    wsc.Cells(sheetdm + 6, 8).Value = bdgc.Attributes("b8").InnerText
+                                    wsc.Cells(sheetdm + 6, 9).Value = bdgc.Attributes("b6").InnerText
+                                    wsc.Cells(sheetdm + 6, 10).Value = bdgc.Attributes("b9").InnerText
+                                    wsc.Cells(sheetdm + 6, 11).Value = "=C" & sheetdm + 6 & "*(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 & "-F" & sheetdm + 6 & "-H" & sheetdm + 6 & "-J" & sheetdm + 6 & ")"
+                                    wsc.Cells(sheetdm + 6, 12).Value = "=C" & sheetdm + 6 & "*(F" & sheetdm + 6 & "+H" & sheetdm + 6 & "+J" & sheetdm + 6 & ")"
+                                    wsc.Cells(sheetdm + 6, 13).Value = "=(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 &
+                                    "-F" & sheetdm + 6 & "-H" & sheetdm + 6 & "-J" & sheetdm + 6 & ")/(E" & sheetdm + 6 & "+G" & sheetdm + 6 & "+I" & sheetdm + 6 & ")"
+                                    hg = wsc.Cells(sheetdm + 6, 13).Value
+                                    If hg >= 0.3 Then
+                                        wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 3
+                                    ElseIf hg < 0.3 And hg >= 0.2 Then
+                                        wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 7
+                                    ElseIf hg < 0.2 And hg >= 0.1 Then
+                                        wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 33
+                                    ElseIf hg < 0.1 Then
+                                        wsc.Cells(sheetdm + 6, 13).Interior.ColorIndex = 4
                                     End If
-                                    xmythfz.Attributes.RemoveAll()
-                                Next
 
-                                ' The placeholder written earlier in column C is replaced by the
-                                ' merged quantities. For example, two items with quantities 10.5
-                                ' and 4 under one key give =10.5+4.
-                                wsc.Cells(sheetdm + 6, 3).Value = "=" & zre
-                            Else '主材分析
+                                    wsc.Cells(sheetdm + 6, 14).Value = bdgc.InnerText
+                                    wsc.Cells(sheetdm + 6, 15).Value = syf
+                                    ' This selection also returns the current element, so its own
+                                    ' quantity is the first term. Every item sharing the same library
+                                    ' key is merged into this one row. syf must not contain a single
+                                    ' quote, since it sits inside a quoted XPath literal.
+                                    ea = appcb.SelectNodes("*[@b10='" & syf & "']")
+                                    zre = ""
+                                    For Each xmythfz In ea
 
-                                wsc = ws_zc
-                                sheetdmm = sheetdmm + 1
-                                wsc.Cells(sheetdmm + 6, 1).Value = sheetdmm
-                                wsc.Cells(sheetdmm + 6, 2).Value = bdgc.Attributes("b1").InnerText
-                                wsc.Cells(sheetdmm + 6, 3).Value = "="
-                                wsc.Cells(sheetdmm + 6, 4).Value = bdgc.Attributes("b3").InnerText
-                                wsc.Cells(sheetdmm + 6, 5).Value = bdgc.Attributes("b4").InnerText
-                                wsc.Cells(sheetdmm + 6, 6).Value = bdgc.Attributes("b7").InnerText
-                                wsc.Cells(sheetdmm + 6, 7).Value = bdgc.Attributes("b5").InnerText
-                                wsc.Cells(sheetdmm + 6, 8).Value = bdgc.Attributes("b8").InnerText
-                                wsc.Cells(sheetdmm + 6, 9).Value = bdgc.Attributes("b6").InnerText
-                                wsc.Cells(sheetdmm + 6, 10).Value = bdgc.Attributes("b9").InnerText
-                                wsc.Cells(sheetdmm + 6, 11).Value = "=C" & sheetdmm + 6 & "*(E" & sheetdmm + 6 & "+G" & sheetdmm + 6 & "+I" & sheetdmm + 6 & "-F" & sheetdmm + 6 & "-H" & sheetdmm + 6 & "-J" & sheetdmm + 6 & ")"
-                                wsc.Cells(sheetdmm + 6, 12).Value = "=C" & sheetdmm + 6 & "*(F" & sheetdmm + 6 & "+H" & sheetdmm + 6 & "+J" & sheetdmm + 6 & ")"
-                                wsc.Cells(sheetdmm + 6, 13).Value = "=(E" & sheetdmm + 6 & "+G" & sheetdmm + 6 & "+I" & sheetdmm + 6 &
-                                "-F" & sheetdmm + 6 & "-H" & sheetdmm + 6 & "-J" & sheetdmm + 6 & ")/(E" & sheetdmm + 6 & "+G" & sheetdmm + 6 & "+I" & sheetdmm + 6 & ")"
-                                hg = wsc.Cells(sheetdmm + 6, 13).Value
-                                If hg >= 0.3 Then
-                                    wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 3
-                                ElseIf hg < 0.3 And hg >= 0.2 Then
-                                    wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 7
-                                ElseIf hg < 0.2 And hg >= 0.1 Then
-                                    wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 33
-                                ElseIf hg < 0.1 Then
-                                    wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 4
+                                        If zre <> "" Then
+                                            mys = xmythfz.Attributes("b2").InnerText
+                                            zre = zre & "+" & mys.ToString
+                                        Else
+                                            mys = xmythfz.Attributes("b2").InnerText
+                                            zre = mys.ToString
+                                        End If
+                                        xmythfz.Attributes.RemoveAll()
+                                    Next
+
+                                    ' The placeholder written earlier in column C is replaced by the
+                                    ' merged quantities. For example, two items with quantities 10.5
+                                    ' and 4 under one key give =10.5+4.
+                                    wsc.Cells(sheetdm + 6, 3).Value = "=" & zre
+                                Else '主材分析
+
+                                    wsc = ws_zc
+                                    sheetdmm = sheetdmm + 1
+                                    wsc.Cells(sheetdmm + 6, 1).Value = sheetdmm
+                                    wsc.Cells(sheetdmm + 6, 2).Value = bdgc.Attributes("b1").InnerText
+                                    wsc.Cells(sheetdmm + 6, 3).Value = "=0"
+                                    wsc.Cells(sheetdmm + 6, 4).Value = bdgc.Attributes("b3").InnerText
+                                    wsc.Cells(sheetdmm + 6, 5).Value = bdgc.Attributes("b4").InnerText
+                                    wsc.Cells(sheetdmm + 6, 6).Value = bdgc.Attributes("b7").InnerText
+                                    wsc.Cells(sheetdmm + 6, 7).Value = bdgc.Attributes("b5").InnerText
+                                    wsc.Cells(sheetdmm + 6, 8).Value = bdgc.Attributes("b8").InnerText
+                                    wsc.Cells(sheetdmm + 6, 9).Value = bdgc.Attributes("b6").InnerText
+                                    wsc.Cells(sheetdmm + 6, 10).Value = bdgc.Attributes("b9").InnerText
+                                    wsc.Cells(sheetdmm + 6, 11).Value = "=C" & sheetdmm + 6 & "*(E" & sheetdmm + 6 & "+G" & sheetdmm + 6 & "+I" & sheetdmm + 6 & "-F" & sheetdmm + 6 & "-H" & sheetdmm + 6 & "-J" & sheetdmm + 6 & ")"
+                                    wsc.Cells(sheetdmm + 6, 12).Value = "=C" & sheetdmm + 6 & "*(F" & sheetdmm + 6 & "+H" & sheetdmm + 6 & "+J" & sheetdmm + 6 & ")"
+                                    wsc.Cells(sheetdmm + 6, 13).Value = "=(E" & sheetdmm + 6 & "+G" & sheetdmm + 6 & "+I" & sheetdmm + 6 &
+                                    "-F" & sheetdmm + 6 & "-H" & sheetdmm + 6 & "-J" & sheetdmm + 6 & ")/(E" & sheetdmm + 6 & "+G" & sheetdmm + 6 & "+I" & sheetdmm + 6 & ")"
+                                    hg = wsc.Cells(sheetdmm + 6, 13).Value
+                                    If hg >= 0.3 Then
+                                        wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 3
+                                    ElseIf hg < 0.3 And hg >= 0.2 Then
+                                        wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 7
+                                    ElseIf hg < 0.2 And hg >= 0.1 Then
+                                        wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 33
+                                    ElseIf hg < 0.1 Then
+                                        wsc.Cells(sheetdmm + 6, 13).Interior.ColorIndex = 4
+                                    End If
+
+                                    wsc.Cells(sheetdmm + 6, 14).Value = bdgc.InnerText
+
+                                    wsc.Cells(sheetdmm + 6, 15).Value = syf
+                                    ea = appcb.SelectNodes("*[@b10='" & syf & "']")
+                                    zre = ""
+                                    For Each xmythfz In ea
+
+                                        If zre <> "" Then
+                                            mys = xmythfz.Attributes("b2").InnerText
+                                            zre = zre & "+" & mys.ToString
+                                        Else
+                                            mys = xmythfz.Attributes("b2").InnerText
+                                            zre = mys.ToString
+                                        End If
+                                        xmythfz.Attributes.RemoveAll()
+                                    Next
+
+                                    wsc.Cells(sheetdmm + 6, 3).Value = "=" & zre
+
                                 End If
+                            End If ' 主材 单价材料
+                            ' Re-selecting after the attributes are stripped is what shrinks the list.
+                            ' Without it ea.Count would never reach zero.
+                            ea = appcb.SelectNodes("*[@b10]")
 
-                                wsc.Cells(sheetdmm + 6, 14).Value = bdgc.InnerText
+                        Loop
+                        ' The scratch list is saved after processing, so its cb elements carry no
+                        ' attributes.
+                        xmlcb.Save(fc & "apple_cbfx_ls.xml")
+                        a = 65
+                        Me.cbfxButton.Text = "导EXCEL   " & a & "%"
+                        ws.Cells(3, 2).Value = gcys
+                        ws.Cells(2, 2).Value = xmysmc
 
-                                wsc.Cells(sheetdmm + 6, 15).Value = syf
-                                ea = appcb.SelectNodes("*[@b10='" & syf & "']")
-                                zre = ""
-                                For Each xmythfz In ea
+                        If sheetdm > 0 Then
+                            ' The total row goes one below the last item. With three items in rows 7
+                            ' to 9, the total is in row 10 and sums K7:K9. fc and fu are reused for
+                            ' the formulas and no longer hold folders after this point.
+                            sheetdm = sheetdm + 1
+                            fc = "=SUM(K7:K" & sheetdm + 5 & ")"
+                            fu = "=SUM(L7:L" & sheetdm + 5 & ")"
 
-                                    If zre <> "" Then
-                                        mys = xmythfz.Attributes("b2").InnerText
-                                        zre = zre & "+" & mys.ToString
-                                    Else
-                                        mys = xmythfz.Attributes("b2").InnerText
-                                        zre = mys.ToString
-                                    End If
-                                    xmythfz.Attributes.RemoveAll()
+                            ws_jc.Cells(sheetdm + 6, 2).Value = "合计(元):"
+                            ws_jc.Cells(sheetdm + 6, 2).Font.Bold = True
+                            ws_jc.Cells(sheetdm + 6, 3).Font.Bold = True
+                            ws_jc.Cells.Range("A" & sheetdm + 6 & ":N" & sheetdm + 6).Interior.ColorIndex = 6
+                            ws_jc.Cells(sheetdm + 6, 11).Value = fc
+                            ws_jc.Cells(sheetdm + 6, 12).Value = fu
+                            ws_jc.Cells(sheetdm + 6, 11).Font.Bold = True
+                            ws_jc.Cells(sheetdm + 6, 12).Font.Bold = True
+                            ' Only the computed values are copied to the summary sheet, so C7 and D7
+                            ' do not follow later hand edits on 基础分析. C holds cost and D holds profit,
+                            ' row 7 for 基础分析 and row 8 for 主材分析.
+                            ws.Cells(7, 3).Value = ws_jc.Cells(sheetdm + 6, 12).Value
+                            ws.Cells(7, 4).Value = ws_jc.Cells(sheetdm + 6, 11).Value
+                        End If
+                        If sheetdmm > 0 Then
+                            sheetdmm = sheetdmm + 1
+                            fc = "=SUM(K7:K" & sheetdmm + 5 & ")"
+                            fu = "=SUM(L7:L" & sheetdmm + 5 & ")"
+
+                            ws_zc.Cells(sheetdmm + 6, 2).Value = "合计(元):"
+                            ws_zc.Cells(sheetdmm + 6, 2).Font.Bold = True
+                            ws_zc.Cells(sheetdmm + 6, 3).Font.Bold = True
+                            ws_zc.Cells.Range("A" & sheetdmm + 6 & ":N" & sheetdmm + 6).Interior.ColorIndex = 6
+                            ws_zc.Cells(sheetdmm + 6, 11).Value = fc
+                            ws_zc.Cells(sheetdmm + 6, 12).Value = fu
+                            ws_zc.Cells(sheetdmm + 6, 11).Font.Bold = True
+                            ws_zc.Cells(sheetdmm + 6, 12).Font.Bold = True
+                            ws.Cells(8, 3).Value = ws_zc.Cells(sheetdmm + 6, 12).Value
+                            ws.Cells(8, 4).Value = ws_zc.Cells(sheetdmm + 6, 11).Value
+                        End If
+
+                        ' Fee rows start at row 9, right below the two sheet totals.
+                        i = 8
+                        ' p综合取费 was skipped while building the list. Its children are fee formulas
+                        ' handled only here.
+                        If mbr00.SelectSingleNode("p综合取费") IsNot Nothing Then
+
+                            Dim pgzf As XmlNode = mbr00.SelectSingleNode("p综合取费")
+                            Dim pksfmj As String = pgzf.Attributes("fjmj").InnerText
+                            ws.Cells(3, 5).Value = pksfmj
+
+                            ' These are the labels for rows 9 to 18. An eleventh fee makes dxzb(i - 9)
+                            ' go out of range, and the export ends through the outer Catch.
+                            dxzb = New String(9) {"三", "四", "五", "六", "七", "八", "九", "十", "十一", "十二"}
+
+                            gfy = "(C7 + D7)"
+                            dxy = "(C8 + D8)"
+
+                            te = 0
+                            ' Tokens in each fee formula z3 are replaced in array order. 一 becomes (C7
+                            ' + D7), 二 becomes (C8 + D8), and CR becomes E3. For example, 一*0.05 turns
+                            ' into (C7 + D7)*0.05.
+                            dxnb = New String(2) {"一", "二", "CR"}
+                            ek = New String(2) {gfy, dxy, "E3"}
+                            For Each dcj In pgzf
+                                i = i + 1
+                                ws.Cells(i, 1).Value = dxzb(i - 9)
+                                ws.Cells(i, 2).Value = dcj.Attributes("z2").InnerText
+
+                                fl = dcj.Attributes("z4").InnerText
+                                ' z4 is a library path and lrbfb the profit share of that fee. A path
+                                ' missing from the library gives Nothing here and ends the export.
+                                bl = appst0.SelectSingleNode(fl).Attributes("lrbfb").InnerText
+                                zhdj = dcj.Attributes("z3").InnerText
+                                For n = 0 To dxnb.Length - 1
+                                    zhdj = Replace(zhdj, dxnb(n), ek(n))
                                 Next
+                                ' After each fee, its row label and expanded formula are appended, so
+                                ' later fees can refer to earlier ones by label. Because 一 is replaced
+                                ' first, a label containing 一, such as 十一, cannot be referred to
+                                ' intact.
+                                ReDim Preserve dxnb(te + 3)
+                                dxnb(te + 3) = dxzb(te)
+                                ReDim Preserve ek(te + 3)
+                                ek(te + 3) = zhdj
 
-                                wsc.Cells(sheetdmm + 6, 3).Value = "=" & zre
+                                te = te + 1
 
-                            End If
-                        End If ' 主材 单价材料
-                        ' Re-selecting after the attributes are stripped is what shrinks the list.
-                        ' Without it ea.Count would never reach zero.
-                        ea = appcb.SelectNodes("*[@b10]")
-
-                    Loop
-                    ' The scratch list is saved after processing, so its cb elements carry no
-                    ' attributes.
-                    xmlcb.Save(fc & "apple_cbfx_ls.xml")
-                    a = 65
-                    Me.cbfxButton.Text = "导EXCEL   " & a & "%"
-                    ws.Cells(3, 2).Value = gcys
-                    ws.Cells(2, 2).Value = xmysmc
-
-                    If sheetdm > 0 Then
-                        ' The total row goes one below the last item. With three items in rows 7
-                        ' to 9, the total is in row 10 and sums K7:K9. fc and fu are reused for
-                        ' the formulas and no longer hold folders after this point.
-                        sheetdm = sheetdm + 1
-                        fc = "=SUM(K7:K" & sheetdm + 5 & ")"
-                        fu = "=SUM(L7:L" & sheetdm + 5 & ")"
-
-                        ws_jc.Cells(sheetdm + 6, 2).Value = "合计(元):"
-                        ws_jc.Cells(sheetdm + 6, 2).Font.Bold = True
-                        ws_jc.Cells(sheetdm + 6, 3).Font.Bold = True
-                        ws_jc.Cells.Range("A" & sheetdm + 6 & ":N" & sheetdm + 6).Interior.ColorIndex = 6
-                        ws_jc.Cells(sheetdm + 6, 11).Value = fc
-                        ws_jc.Cells(sheetdm + 6, 12).Value = fu
-                        ws_jc.Cells(sheetdm + 6, 11).Font.Bold = True
-                        ws_jc.Cells(sheetdm + 6, 12).Font.Bold = True
-                        ' Only the computed values are copied to the summary sheet, so C7 and D7
-                        ' do not follow later hand edits on 基础分析. C holds cost and D holds profit,
-                        ' row 7 for 基础分析 and row 8 for 主材分析.
-                        ws.Cells(7, 3).Value = ws_jc.Cells(sheetdm + 6, 12).Value
-                        ws.Cells(7, 4).Value = ws_jc.Cells(sheetdm + 6, 11).Value
-                    End If
-                    If sheetdmm > 0 Then
-                        sheetdmm = sheetdmm + 1
-                        fc = "=SUM(K7:K" & sheetdmm + 5 & ")"
-                        fu = "=SUM(L7:L" & sheetdmm + 5 & ")"
-
-                        ws_zc.Cells(sheetdmm + 6, 2).Value = "合计(元):"
-                        ws_zc.Cells(sheetdmm + 6, 2).Font.Bold = True
-                        ws_zc.Cells(sheetdmm + 6, 3).Font.Bold = True
-                        ws_zc.Cells.Range("A" & sheetdmm + 6 & ":N" & sheetdmm + 6).Interior.ColorIndex = 6
-                        ws_zc.Cells(sheetdmm + 6, 11).Value = fc
-                        ws_zc.Cells(sheetdmm + 6, 12).Value = fu
-                        ws_zc.Cells(sheetdmm + 6, 11).Font.Bold = True
-                        ws_zc.Cells(sheetdmm + 6, 12).Font.Bold = True
-                        ws.Cells(8, 3).Value = ws_zc.Cells(sheetdmm + 6, 12).Value
-                        ws.Cells(8, 4).Value = ws_zc.Cells(sheetdmm + 6, 11).Value
-                    End If
-
-                    ' Fee rows start at row 9, right below the two sheet totals.
-                    i = 8
-                    ' p综合取费 was skipped while building the list. Its children are fee formulas
-                    ' handled only here.
-                    If mbr00.SelectSingleNode("p综合取费") IsNot Nothing Then
-
-                        Dim pgzf As XmlNode = mbr00.SelectSingleNode("p综合取费")
-                        Dim pksfmj As String = pgzf.Attributes("fjmj").InnerText
-                        ws.Cells(3, 5).Value = pksfmj
-
-                        ' These are the labels for rows 9 to 18. An eleventh fee makes dxzb(i - 9)
-                        ' go out of range, and the export ends through the outer Catch.
-                        dxzb = New String(9) {"三", "四", "五", "六", "七", "八", "九", "十", "十一", "十二"}
-
-                        gfy = "(C7 + D7)"
-                        dxy = "(C8 + D8)"
-
-                        te = 0
-                        ' Tokens in each fee formula z3 are replaced in array order. 一 becomes (C7
-                        ' + D7), 二 becomes (C8 + D8), and CR becomes E3. For example, 一*0.05 turns
-                        ' into (C7 + D7)*0.05.
-                        dxnb = New String(2) {"一", "二", "CR"}
-                        ek = New String(2) {gfy, dxy, "E3"}
-                        For Each dcj In pgzf
-                            i = i + 1
-                            ws.Cells(i, 1).Value = dxzb(i - 9)
-                            ws.Cells(i, 2).Value = dcj.Attributes("z2").InnerText
-
-                            fl = dcj.Attributes("z4").InnerText
-                            ' z4 is a library path and lrbfb the profit share of that fee. A path
-                            ' missing from the library gives Nothing here and ends the export.
-                            bl = appst0.SelectSingleNode(fl).Attributes("lrbfb").InnerText
-                            zhdj = dcj.Attributes("z3").InnerText
-                            For n = 0 To dxnb.Length - 1
-                                zhdj = Replace(zhdj, dxnb(n), ek(n))
+                                ' The fee amount is split into cost (column C) and profit (column D).
+                                ' With bl 0.2 and an amount of 1000, C gets 800 and D gets 200.
+                                ws.Cells(i, 3).Value = "=(" & zhdj & ")*" & (1 - CDbl(bl))
+                                ws.Cells(i, 4).Value = "=(" & zhdj & ")*" & bl
+                                ws.Cells(i, 5).Value = bl
                             Next
-                            ' After each fee, its row label and expanded formula are appended, so
-                            ' later fees can refer to earlier ones by label. Because 一 is replaced
-                            ' first, a label containing 一, such as 十一, cannot be referred to
-                            ' intact.
-                            ReDim Preserve dxnb(te + 3)
-                            dxnb(te + 3) = dxzb(te)
-                            ReDim Preserve ek(te + 3)
-                            ek(te + 3) = zhdj
 
-                            te = te + 1
+                        End If
+                        a = 90
+                        Me.cbfxButton.Text = "导EXCEL   " & a & "%"
+                        ' The closing row sums every row from 7 down. E is profit / (cost + profit),
+                        ' so C 800 and D 200 give 0.2.
+                        i = i + 1
+                        ws.Cells.Range("A" & i & ":B" & i).Merge(True)
+                        ws.Cells(i, 1).Value = "报价综合分析:"
+                        ws.Cells(i, 1).Font.Bold = True
 
-                            ' The fee amount is split into cost (column C) and profit (column D).
-                            ' With bl 0.2 and an amount of 1000, C gets 800 and D gets 200.
-                            ws.Cells(i, 3).Value = "=(" & zhdj & ")*" & (1 - CDbl(bl))
-                            ws.Cells(i, 4).Value = "=(" & zhdj & ")*" & bl
-                            ws.Cells(i, 5).Value = bl
-                        Next
-
-                    End If
-                    a = 90
-                    Me.cbfxButton.Text = "导EXCEL   " & a & "%"
-                    ' The closing row sums every row from 7 down. E is profit / (cost + profit),
-                    ' so C 800 and D 200 give 0.2.
-                    i = i + 1
-                    ws.Cells.Range("A" & i & ":B" & i).Merge(True)
-                    ws.Cells(i, 1).Value = "报价综合分析:"
-                    ws.Cells(i, 1).Font.Bold = True
-
-                    ws.Cells(i, 1).HorizontalAlignment = XlHAlign.xlHAlignCenter
-                    ws.Cells(i, 1).VerticalAlignment = XlHAlign.xlHAlignCenter
-                    ws.Cells.Range("A" & i & ":E" & i).Interior.ColorIndex = 8
-                    ws.Cells(i, 3).Value = "=Sum(C7:C" & i - 1 & ")"
-                    ws.Cells(i, 4).Value = "=Sum(D7:D" & i - 1 & ")"
-                    ws.Cells(i, 5).Value = "=D" & i & "/(C" & i & "+D" & i & ")"
-                    ws.Cells(i, 3).Font.Bold = True
-                    ws.Cells(i, 4).Font.Bold = True
-                    ws.Cells(i, 5).Font.Bold = True
-                    ws.Cells(1, 1).Value = Path.GetFileNameWithoutExtension(f) & "利润分析表"
-                    wb.Save()
+                        ws.Cells(i, 1).HorizontalAlignment = XlHAlign.xlHAlignCenter
+                        ws.Cells(i, 1).VerticalAlignment = XlHAlign.xlHAlignCenter
+                        ws.Cells.Range("A" & i & ":E" & i).Interior.ColorIndex = 8
+                        ws.Cells(i, 3).Value = "=Sum(C7:C" & i - 1 & ")"
+                        ws.Cells(i, 4).Value = "=Sum(D7:D" & i - 1 & ")"
+                        ws.Cells(i, 5).Value = "=D" & i & "/(C" & i & "+D" & i & ")"
+                        ws.Cells(i, 3).Font.Bold = True
+                        ws.Cells(i, 4).Font.Bold = True
+                        ws.Cells(i, 5).Font.Bold = True
+                        ws.Cells(1, 1).Value = Path.GetFileNameWithoutExtension(f) & "利润分析表"
+                        wb.Save()
+                    Finally
+                        excelApp.Interactive = True
+                    End Try
                 End Using
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             ' This runs on every path, including cancel and failure, and restores the button
             ' label.

@@ -51,8 +51,8 @@ Partial Public Class Form1
                 My.Computer.FileSystem.CopyDirectory(path_app & "苹果词库", path_old & "红苹果模板备份\苹果词库", True)
                 My.Computer.FileSystem.CopyDirectory(path_app & "图库管理", path_old & "红苹果模板备份\图库管理", True)
                 My.Computer.FileSystem.CopyDirectory(path_app & "图框", path_old & "红苹果模板备份\图框", True)
-                ' File.Copy throws if a source file is missing, and the empty Catch ends the
-                ' backup silently, so any items listed after it are not copied.
+                ' File.Copy throws if a source file is missing. The backup then ends with a
+                ' message, and any items listed after it are not copied.
                 File.Copy(path_app & "apple-fkfs.ini", path_old & "红苹果模板备份\apple-fkfs.ini", True)
                 File.Copy(path_app & "apple.ico", path_old & "红苹果模板备份\apple.ico", True)
                 File.Copy(path_app & "模板A.xls", path_old & "红苹果模板备份\模板A.xls", True)
@@ -65,6 +65,7 @@ Partial Public Class Form1
                 File.Copy(path_app & "apple_cal_gcl.xml", path_old & "红苹果模板备份\apple_cal_gcl.xml", True)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -86,46 +87,52 @@ Partial Public Class Form1
                     ' answer in the hidden instance.
                     xlApp.DisplayAlerts = False
                     xlApp.ScreenUpdating = False
-                    xjsa = xlApp.Workbooks.Open(strfilepath & "模板A.xls")
-                    xjsb = xlApp.Workbooks.Open(strfilepath & "模板B.xls")
-                    xjsc = xlApp.Workbooks.Open(strfilepath & "模板C.xls")
-                    xjsd = xlApp.Workbooks.Open(strfilepath & "模板D.xls")
-                    xjse = xlApp.Workbooks.Open(strfilepath & "模板E.xls")
+                    Try
+                        xjsa = xlApp.Workbooks.Open(strfilepath & "模板A.xls")
+                        xjsb = xlApp.Workbooks.Open(strfilepath & "模板B.xls")
+                        xjsc = xlApp.Workbooks.Open(strfilepath & "模板C.xls")
+                        xjsd = xlApp.Workbooks.Open(strfilepath & "模板D.xls")
+                        xjse = xlApp.Workbooks.Open(strfilepath & "模板E.xls")
 
-                    ' Cell (1, 1) is A1 on the quote sheet. Each template must contain these sheet
-                    ' names, or the write throws and no later workbook is saved.
-                    xjsa.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
-                    ' Cell (21, 1) is A21. It gets the "编制单位:" prefix, so entering X stores
-                    ' "编制单位:X".
-                    xjsa.Worksheets("封面A").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
-                    xjsb.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
-                    xjsb.Worksheets("封面B").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
-                    xjsc.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
-                    xjsc.Worksheets("封面C").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
-                    xjsd.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
-                    xjsd.Worksheets("封面D").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
-                    xjse.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
-                    xjse.Worksheets("封面E").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                        ' Cell (1, 1) is A1 on the quote sheet. Each template must contain these sheet
+                        ' names, or the write throws and no later workbook is saved.
+                        xjsa.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                        ' Cell (21, 1) is A21. It gets the "编制单位:" prefix, so entering X stores
+                        ' "编制单位:X".
+                        xjsa.Worksheets("封面A").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                        xjsb.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                        xjsb.Worksheets("封面B").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                        xjsc.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                        xjsc.Worksheets("封面C").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                        xjsd.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                        xjsd.Worksheets("封面D").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
+                        xjse.Worksheets("报价").Cells(1, 1).Value = gsmcTextBox.Text
+                        xjse.Worksheets("封面E").Cells(21, 1).Value = "编制单位:" & gsmcTextBox.Text
 
-                    xjsa.Save()
-                    xjsb.Save()
-                    xjsc.Save()
-                    xjsd.Save()
-                    xjse.Save()
+                        xjsa.Save()
+                        xjsb.Save()
+                        xjsc.Save()
+                        xjsd.Save()
+                        xjse.Save()
 
-                    ' Each workbook is saved above, so closing without saving loses nothing.
-                    xjsa.Close(False)
-                    xjsa.Dispose()
-                    xjsb.Close(False)
-                    xjsb.Dispose()
-                    xjsc.Close(False)
-                    xjsc.Dispose()
-                    xjsd.Close(False)
-                    xjsd.Dispose()
-                    xjse.Close(False)
-                    xjse.Dispose()
+                        ' Each workbook is saved above, so closing without saving loses nothing.
+                        xjsa.Close(False)
+                        xjsa.Dispose()
+                        xjsb.Close(False)
+                        xjsb.Dispose()
+                        xjsc.Close(False)
+                        xjsc.Dispose()
+                        xjsd.Close(False)
+                        xjsd.Dispose()
+                        xjse.Close(False)
+                        xjse.Dispose()
+                    Finally
+                        ' Quitting also closes a workbook left open by a failed write.
+                        xlApp.Quit()
+                    End Try
                 End Using
             Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
         Else
             xgButton.Text = "保存公司名称"

@@ -4,7 +4,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Converts the workbook named in ek into a .rpk library beside it, with one element per item
-    ''' sheet and one for the 综合取费 sheet. Any exception is swallowed and the label is reset.
+    ''' sheet and one for the 综合取费 sheet. Any exception is shown in a message and the label is
+    ''' reset.
     ''' </summary>
     Private Sub exlzk_Click(sender As Object, e As EventArgs) Handles exlzkButton.Click
         Try
@@ -43,8 +44,9 @@ Partial Public Class Form1
                         si = 0
                         groupBoxBb.Text = "EXCEL转苹果库     " & CStr(si) & "%"
                         ' Progress step per item sheet, leaving one sheet for 综合取费. For example, 5
-                        ' sheets give Fix(98 / 4) = 24 per sheet. 100% is set only after saving.
-                        sj = CInt(Fix(98 / (workbook.Worksheets.Count - 1)))
+                        ' sheets give Fix(98 / 4) = 24 per sheet, and a single sheet 98. 100% is set
+                        ' only after saving.
+                        sj = CInt(Fix(98 / Math.Max(workbook.Worksheets.Count - 1, 1)))
                         For Each sheet In workbook.Worksheets
                             Dim xel As System.Xml.XmlElement
                             Dim xitem As System.Xml.XmlElement
@@ -53,7 +55,7 @@ Partial Public Class Form1
                             If StrComp(sheet.Name, "综合取费", CompareMethod.Binary) <> 0 Then
                                 worksheet = workbook.Sheets(sheet.Name)
                                 ' A sheet name that is not a valid XML name makes CreateElement
-                                ' throw, and the catch ends the run before Save.
+                                ' throw, and the catch ends the run with a message before Save.
                                 xel = xd.CreateElement(Trim(sheet.Name))
                                 ' Data starts at row 2. The sheet ends at the first row whose
                                 ' column A is empty and not part of a multi-row merge.
@@ -165,6 +167,7 @@ Partial Public Class Form1
                 End Using
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             ' Runs on success, on error and on invalid input.
             groupBoxBb.Text = "EXCEL单价库表转苹果rpk库"

@@ -72,7 +72,7 @@ Partial Public Class Form1
                                     xligbpi.Cells(row, 2).Value = n.Name
                                     ' Every item must carry mc, dw, sh, lrl, rgcb, clcb, flcb
                                     ' and gdgs. A missing one throws, and the outer Catch ends
-                                    ' the conversion with no message.
+                                    ' the conversion with a message.
                                     xligbpi.Cells(row, 3).Value = n.Attributes("mc").Value
                                     xligbpi.Cells(row, 4).Value = n.Attributes("dw").Value
                                     xligbpi.Cells(row, 5).Value = n.Attributes("sh").Value
@@ -150,6 +150,7 @@ Partial Public Class Form1
                 End Try
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             ' The caption is restored whether the conversion succeeded or not.
             groupBoxAa.Text = "红苹果单价库（.rpk）转化为EXCEL单价库表"

@@ -304,7 +304,7 @@ Partial Class LauncherForm
         Dim TreeNode282 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("宝鸡市")
         Dim TreeNode283 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("咸阳市")
         Dim TreeNode284 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("商洛市")
-        Dim TreeNode285 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("银川市")
+        Dim TreeNode285 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("铜川市")
         Dim TreeNode286 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("陕西省", New System.Windows.Forms.TreeNode() {TreeNode276, TreeNode277, TreeNode278, TreeNode279, TreeNode280, TreeNode281, TreeNode282, TreeNode283, TreeNode284, TreeNode285})
         Dim TreeNode287 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("兰州市")
         Dim TreeNode288 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("嘉峪关市")
@@ -1017,7 +1017,7 @@ Partial Class LauncherForm
         TreeNode284.Name = "sxs9"
         TreeNode284.Text = "商洛市"
         TreeNode285.Name = "sxs10"
-        TreeNode285.Text = "银川市"
+        TreeNode285.Text = "铜川市"
         TreeNode286.Name = "节点23"
         TreeNode286.Text = "陕西省"
         TreeNode287.Name = "gss1"

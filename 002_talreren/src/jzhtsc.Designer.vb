@@ -9,6 +9,11 @@ Partial Class jzhtsc
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            ' The Excel instance that excelvalue reads through goes with the form, once.
+            If disposing AndAlso Not IsDisposed Then
+                excelapp.Quit()
+                excelapp.Dispose()
+            End If
         Finally
             MyBase.Dispose(disposing)
         End Try

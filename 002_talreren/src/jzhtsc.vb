@@ -267,7 +267,7 @@ Public Class jzhtsc
         Try
             Dim i = 0
             Dim fkbl As String
-            Dim a As Integer = 0
+            Dim a As Decimal = 0
 
             Using cf As New IO.StreamWriter(path & "apple-fkfs.ini", False, System.Text.Encoding.BigEndianUnicode)
                 fkbl = fkjddwg.Item("m2", i).Value
@@ -293,8 +293,8 @@ Public Class jzhtsc
             fkjddwg.ClearSelection()
 
 
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -311,7 +311,7 @@ Public Class jzhtsc
                     fkbl = fkjddwg.Item("m2", i3).Value
                 Loop
             Else
-                Dim a = 0, b As Integer = 0, c As Integer = 0, fkbl As String, zje As Integer
+                Dim a As Decimal = 0, b As Integer = 0, c As Integer = 0, fkbl As String, zje As Integer
                 Dim i2 As Integer
                 ' Count - 2 skips the grid's trailing new-row placeholder. A blank percentage
                 ' counts as 0%.
@@ -363,7 +363,7 @@ Public Class jzhtsc
     ''' </summary>
     Private Function isopen(ByVal path_string As String) As Boolean
         Try
-            Dim fs As New System.IO.FileStream(path_string, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            Dim fs As New System.IO.FileStream(path_string, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             fs.Dispose()
             Return False
 
@@ -391,11 +391,11 @@ Public Class jzhtsc
                 End If
                 ' Word is made visible and stays open after saving; nothing here closes it.
                 Dim excelapp As New NetOffice.WordApi.Application  '定义应用变量
-                excelapp.Visible = True
                 If excelapp = Nothing Then
                     MsgBox("没有EXCEL被安装，请安装EXCEL程序！", MsgBoxStyle.OkOnly, "警告")
                     Exit Sub
                 End If
+                excelapp.Visible = True
 
 
                 Dim ExcelBook As Document = excelapp.Documents.Open(path & "合同模板.doc")
@@ -466,7 +466,7 @@ Public Class jzhtsc
                 Dim sDate As String = yy.Text & "/" & mm.Text & "/" & dd.Text
                 ' The date is parsed with the current culture. An impossible day, such as 31 in
                 ' month 2, throws here and leaves the document filled up to this point and
-                ' unsaved.
+                ' unsaved, with a message.
                 startDate = sDate
                 '返回一个日期，该日期是在给定的 startDate 上添加指定的日期(gqts.Value)间隔偏移量后得到的
                 endDate = startDate.AddDays(Val(gqts.Value))
@@ -500,8 +500,8 @@ Public Class jzhtsc
 
                 MsgBox("合同模板文件被打开，程序无法写入内容，请关闭文件后再点确定生成合同！")
             End If
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -561,7 +561,7 @@ Public Class jzhtsc
     Private Sub sx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sx.Click
         Try
 
-            Dim a = 0, b As Integer = 0, c As Integer = 0, fkbl As String, zje As Integer
+            Dim a As Decimal = 0, b As Integer = 0, c As Integer = 0, fkbl As String, zje As Integer
             Dim i2 As Integer
             For i2 = 0 To fkjddwg.Rows.Count - 2
                 fkbl = fkjddwg.Item("m2", i2).Value

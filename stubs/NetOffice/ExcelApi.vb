@@ -237,7 +237,7 @@ Namespace NetOffice.ExcelApi
         ''' <summary>
         ''' Reads the first cell: Nothing when empty, a formula's calculated result, an error as its
         ''' number. Writing stores text that reads as a number as a number, and text beginning with
-        ''' "=" as a formula; a lone "=" stays text.
+        ''' "=" as a formula; a lone "=" is refused as an invalid formula, as in Excel.
         ''' </summary>
         Public Property Value As Object
             Get
@@ -263,7 +263,9 @@ Namespace NetOffice.ExcelApi
                         cell.SetCellType(CellType.Blank)
                     ElseIf text Is Nothing Then
                         If TypeOf value Is Boolean Then cell.SetCellValue(CBool(value)) Else cell.SetCellValue(CDbl(value))
-                    ElseIf text.Length > 1 AndAlso text.StartsWith("=") Then
+                    ElseIf text = "=" Then
+                        Throw New ArgumentException("Invalid formula: =")
+                    ElseIf text.StartsWith("=") Then
                         cell.SetCellFormula(text.Substring(1))
                     ElseIf Double.TryParse(text, NumberStyles.Float, CultureInfo.CurrentCulture, number) Then
                         cell.SetCellValue(number)

@@ -127,6 +127,12 @@ Public Class ContractTests
         Assert.Contains("四、付款方式：签订合同当日，发包方支付首期工程款3000元（叁仟圆整）；水电工程验收合格后，发包方支付第二期工程款3000元（叁仟圆整）；" &
                         "木工及油漆工程完工后，发包方支付第三期工程款3500元（叁仟伍佰圆整）；竣工验收合格后，发包方支付尾款501元（伍佰零壹圆整）；", contract)
         Assert.Contains("五、工期：20天，自2026年1月20日开工，至2026年2月9日竣工。", contract)
+        ' A start date that doesn't exist stops it with a message and saves nothing.
+        form.mm.Text = "2"
+        form.dd.Text = "31"
+        form.htbclj.Text = Path.Combine(NewFolder(), "合同.doc")
+        Assert.Single(Click(form.qd))
+        Assert.False(File.Exists(form.htbclj.Text))
     End Sub
 
     <Fact>

@@ -68,6 +68,9 @@ Public Class StartupTests
                             "模板A.xls", "模板B.xls", "模板C.xls", "模板D.xls", "模板E.xls", "applekjj.xml", "apple_cal_gcl.xml"}
             Assert.Equal(File.ReadAllBytes(Path.Combine(Folder, copied)), File.ReadAllBytes(Path.Combine(backup, copied)))
         Next
+        ' A file missing from the install folder stops the backup with a message.
+        File.Delete(Path.Combine(Folder, "applekjj.xml"))
+        Assert.Single(Click(Shown(New Form1()).Button1, NewFolder()))
     End Sub
 
     <Fact>
@@ -86,6 +89,10 @@ Public Class StartupTests
             Assert.Equal("编制单位:明远装饰有限公司", book.GetSheet("封面" & letter).GetRow(20).GetCell(0).StringCellValue)
         Next
         Assert.Equal("明远装饰有限公司", Shown(New Form1()).gsmcTextBox.Text)
+        ' A template missing from the install folder stops the save with a message.
+        File.Delete(Path.Combine(Folder, "模板C.xls"))
+        Click(form.xgButton)
+        Assert.Single(Click(form.xgButton))
     End Sub
 
     <Fact>
@@ -142,5 +149,8 @@ Public Class StartupTests
         Dim opened As New ApplePriceList(file)
         opened.SaveXmlElement("appleku", "dw", "m3")
         Assert.Equal("m3", XDocument.Load(file).Root.Element("dw").Value)
+        ' A failure reaches the caller: an entry without a value, a folder that isn't there.
+        Assert.Throws(Of IndexOutOfRangeException)(Sub() list.app_xmlelm_nodadd(file, "appleku", {"sh"}))
+        Assert.Throws(Of DirectoryNotFoundException)(Sub() list.app_xmlfile_add(Path.Combine(file, "none", "list.xml"), "appleku"))
     End Sub
 End Class

@@ -77,6 +77,10 @@ Public Class WorkbookTests
         Assert.Equal({152.0, 400, 17.075, 0, 100, 669.075}, Enumerable.Range(7, 6).Select(Function(row) number("综合分析", row, 4)))
         Assert.Equal({100.0, 0.5, 0, 0.5, Math.Round(669.075 / 3423.444815, 6)}, {number("综合分析", 3, 5), number("综合分析", 9, 5), number("综合分析", 10, 5), number("综合分析", 11, 5), number("综合分析", 12, 5)})
         Assert.Equal("A12:B12", book.GetSheet("综合分析").GetMergedRegion(0).FormatAsString())
+        ' A fee whose library path is missing stops the export with a message.
+        rap.<appleys>.<p综合取费>.<x>.Last().SetAttributeValue("z4", "综合取费/F999")
+        rap.Save(budget)
+        Assert.Single(Click(form.cbfxButton, budget))
     End Sub
 
     <Fact>
@@ -107,6 +111,13 @@ Public Class WorkbookTests
         library = XElement.Load(Path.ChangeExtension(form.ekTextBox.Text, ".rpk"))
         Assert.Equal({"综合取费", "基础工程"}, library.Elements().Select(Function(sheet) sheet.Name.LocalName))
         Assert.Equal({"A001", "A002", "B001"}, library.<基础工程>.Elements().Select(Function(item) item.Name.LocalName))
+        ' A workbook of one item sheet converts too; an item without its code stops it with a message.
+        form.ekTextBox.Text = Path.Combine(NewFolder(), "单表.xls")
+        Workbook(form.ekTextBox.Text, {"基础工程", "A2", "墙面", "B2", "A001", "C2", "墙面乳胶漆"})
+        Assert.Empty(Click(form.exlzkButton))
+        Assert.Equal("墙面乳胶漆", XElement.Load(Path.ChangeExtension(form.ekTextBox.Text, ".rpk")).<基础工程>.<A001>.@mc)
+        Workbook(form.ekTextBox.Text, {"基础工程", "A2", "墙面", "C2", "墙面乳胶漆"})
+        Assert.Single(Click(form.exlzkButton))
     End Sub
 
     <Fact>
@@ -155,6 +166,11 @@ Public Class WorkbookTests
         form.ekTextBox.Text = Path.ChangeExtension(library, ".xls")
         Click(form.exlzkButton)
         Assert.Equal(before, prices(XElement.Load(library)))
+        ' An item without its unit stops the conversion with a message.
+        Dim broken = XElement.Load(library)
+        broken.Elements().First().Elements().First().SetAttributeValue("dw", Nothing)
+        broken.Save(library)
+        Assert.Single(Click(form.kzexlButton))
     End Sub
 
     <Fact>
