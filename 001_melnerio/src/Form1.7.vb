@@ -145,8 +145,12 @@ Partial Public Class Form1
                         .Save()
                     End With
                 Finally
-                    ' Runs even when writing fails, so the NetOffice proxy is always disposed.
-                    If Not exApp Is Nothing Then exApp.Dispose()
+                    ' Runs even when writing fails, so the visible Excel is left updating its
+                    ' screen and the NetOffice proxy is always disposed.
+                    If Not exApp Is Nothing Then
+                        exApp.ScreenUpdating = True
+                        exApp.Dispose()
+                    End If
                 End Try
             End If
         Catch ex As Exception
