@@ -1,3 +1,4 @@
+Imports System.Xml.XPath
 Imports System.CodeDom.Compiler
 Imports System.Reflection
 Partial Public Class Form1
