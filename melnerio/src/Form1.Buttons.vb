@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub HelpFileButton_Click(sender As Object, e As EventArgs) Handles HelpFileButton.Click
         Try
             Dim path_app As String = System.Windows.Forms.Application.StartupPath
             ' StartupPath may come back without a trailing backslash, so one is added before file
@@ -28,7 +28,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub BackupButton_Click(sender As Object, e As EventArgs) Handles BackupButton.Click
         Dim path_old As String
         Dim result As System.Windows.Forms.DialogResult
         Try

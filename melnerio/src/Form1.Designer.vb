@@ -9,31 +9,31 @@ Partial Class Form1
         Me.qdButton = New System.Windows.Forms.Button()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.dekComboBox = New System.Windows.Forms.ComboBox()
-        Me.FirstActionButton = New System.Windows.Forms.Button()
+        Me.LibraryFolderButton = New System.Windows.Forms.Button()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.lbcadx = New System.Windows.Forms.Label()
         Me.cbfxButton = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.ItemCheckBox = New System.Windows.Forms.CheckBox()
-        Me.ThirdOptionCheckBox = New System.Windows.Forms.CheckBox()
+        Me.BackupButton = New System.Windows.Forms.Button()
+        Me.HelpFileButton = New System.Windows.Forms.Button()
+        Me.qddCheckBox = New System.Windows.Forms.CheckBox()
+        Me.zcflCheckBox = New System.Windows.Forms.CheckBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.gsmcTextBox = New System.Windows.Forms.TextBox()
         Me.xgButton = New System.Windows.Forms.Button()
         Me.GroupBox5 = New System.Windows.Forms.GroupBox()
         Me.rjbtTextBox = New System.Windows.Forms.TextBox()
         Me.rjbtxsButton = New System.Windows.Forms.Button()
-        Me.groupBoxBb = New System.Windows.Forms.GroupBox()
+        Me.exlzkGroupBox = New System.Windows.Forms.GroupBox()
         Me.ekTextBox = New System.Windows.Forms.TextBox()
         Me.bt2Button = New System.Windows.Forms.Button()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.kmc = New System.Windows.Forms.TextBox()
         Me.cbglzh = New System.Windows.Forms.CheckBox()
         Me.exlzkButton = New System.Windows.Forms.Button()
-        Me.groupBoxAa = New System.Windows.Forms.GroupBox()
+        Me.kzexlGroupBox = New System.Windows.Forms.GroupBox()
         Me.keTextBox = New System.Windows.Forms.TextBox()
         Me.bt1Button = New System.Windows.Forms.Button()
-        Me.RadioOption1 = New System.Windows.Forms.RadioButton()
+        Me.OriginalPriceRadioButton = New System.Windows.Forms.RadioButton()
         Me.cblrl = New System.Windows.Forms.RadioButton()
         Me.xslrl = New System.Windows.Forms.RadioButton()
         Me.kzexlButton = New System.Windows.Forms.Button()
@@ -42,8 +42,8 @@ Partial Class Form1
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
         Me.GroupBox5.SuspendLayout()
-        Me.groupBoxBb.SuspendLayout()
-        Me.groupBoxAa.SuspendLayout()
+        Me.exlzkGroupBox.SuspendLayout()
+        Me.kzexlGroupBox.SuspendLayout()
         Me.SuspendLayout()
         '
         'GroupBox1
@@ -53,7 +53,7 @@ Partial Class Form1
         Me.GroupBox1.Controls.Add(Me.qdButton)
         Me.GroupBox1.Controls.Add(Me.Label2)
         Me.GroupBox1.Controls.Add(Me.dekComboBox)
-        Me.GroupBox1.Controls.Add(Me.FirstActionButton)
+        Me.GroupBox1.Controls.Add(Me.LibraryFolderButton)
         Me.GroupBox1.Controls.Add(Me.Label3)
         Me.GroupBox1.Controls.Add(Me.lbcadx)
         Me.GroupBox1.Location = New System.Drawing.Point(8, 8)
@@ -107,14 +107,14 @@ Partial Class Form1
         Me.dekComboBox.TabIndex = 5
         Me.dekComboBox.FormattingEnabled = True
         '
-        'FirstActionButton
+        'LibraryFolderButton
         '
-        Me.FirstActionButton.Location = New System.Drawing.Point(450, 50)
-        Me.FirstActionButton.Name = "FirstActionButton"
-        Me.FirstActionButton.Size = New System.Drawing.Size(120, 26)
-        Me.FirstActionButton.TabIndex = 6
-        Me.FirstActionButton.Text = "打开库文件夹"
-        Me.FirstActionButton.UseVisualStyleBackColor = True
+        Me.LibraryFolderButton.Location = New System.Drawing.Point(450, 50)
+        Me.LibraryFolderButton.Name = "LibraryFolderButton"
+        Me.LibraryFolderButton.Size = New System.Drawing.Size(120, 26)
+        Me.LibraryFolderButton.TabIndex = 6
+        Me.LibraryFolderButton.Text = "打开库文件夹"
+        Me.LibraryFolderButton.UseVisualStyleBackColor = True
         '
         'Label3
         '
@@ -143,43 +143,43 @@ Partial Class Form1
         Me.cbfxButton.Text = "导出EXCEL成本分析表--->"
         Me.cbfxButton.UseVisualStyleBackColor = True
         '
-        'Button1
+        'BackupButton
         '
-        Me.Button1.Location = New System.Drawing.Point(216, 130)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(100, 28)
-        Me.Button1.TabIndex = 10
-        Me.Button1.Text = "模板备份"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BackupButton.Location = New System.Drawing.Point(216, 130)
+        Me.BackupButton.Name = "BackupButton"
+        Me.BackupButton.Size = New System.Drawing.Size(100, 28)
+        Me.BackupButton.TabIndex = 10
+        Me.BackupButton.Text = "模板备份"
+        Me.BackupButton.UseVisualStyleBackColor = True
         '
-        'Button3
+        'HelpFileButton
         '
-        Me.Button3.Location = New System.Drawing.Point(324, 130)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(80, 28)
-        Me.Button3.TabIndex = 11
-        Me.Button3.Text = "帮助"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.HelpFileButton.Location = New System.Drawing.Point(324, 130)
+        Me.HelpFileButton.Name = "HelpFileButton"
+        Me.HelpFileButton.Size = New System.Drawing.Size(80, 28)
+        Me.HelpFileButton.TabIndex = 11
+        Me.HelpFileButton.Text = "帮助"
+        Me.HelpFileButton.UseVisualStyleBackColor = True
         '
-        'ItemCheckBox
+        'qddCheckBox
         '
-        Me.ItemCheckBox.AutoSize = True
-        Me.ItemCheckBox.Location = New System.Drawing.Point(416, 136)
-        Me.ItemCheckBox.Name = "ItemCheckBox"
-        Me.ItemCheckBox.Size = New System.Drawing.Size(42, 16)
-        Me.ItemCheckBox.TabIndex = 12
-        Me.ItemCheckBox.Text = "qdd"
-        Me.ItemCheckBox.UseVisualStyleBackColor = True
+        Me.qddCheckBox.AutoSize = True
+        Me.qddCheckBox.Location = New System.Drawing.Point(416, 136)
+        Me.qddCheckBox.Name = "qddCheckBox"
+        Me.qddCheckBox.Size = New System.Drawing.Size(42, 16)
+        Me.qddCheckBox.TabIndex = 12
+        Me.qddCheckBox.Text = "qdd"
+        Me.qddCheckBox.UseVisualStyleBackColor = True
         '
-        'ThirdOptionCheckBox
+        'zcflCheckBox
         '
-        Me.ThirdOptionCheckBox.AutoSize = True
-        Me.ThirdOptionCheckBox.Location = New System.Drawing.Point(496, 136)
-        Me.ThirdOptionCheckBox.Name = "ThirdOptionCheckBox"
-        Me.ThirdOptionCheckBox.Size = New System.Drawing.Size(48, 16)
-        Me.ThirdOptionCheckBox.TabIndex = 13
-        Me.ThirdOptionCheckBox.Text = "zcfl"
-        Me.ThirdOptionCheckBox.UseVisualStyleBackColor = True
+        Me.zcflCheckBox.AutoSize = True
+        Me.zcflCheckBox.Location = New System.Drawing.Point(496, 136)
+        Me.zcflCheckBox.Name = "zcflCheckBox"
+        Me.zcflCheckBox.Size = New System.Drawing.Size(48, 16)
+        Me.zcflCheckBox.TabIndex = 13
+        Me.zcflCheckBox.Text = "zcfl"
+        Me.zcflCheckBox.UseVisualStyleBackColor = True
         '
         'GroupBox2
         '
@@ -237,20 +237,20 @@ Partial Class Form1
         Me.rjbtxsButton.Text = "软件标头显示"
         Me.rjbtxsButton.UseVisualStyleBackColor = True
         '
-        'groupBoxBb
+        'exlzkGroupBox
         '
-        Me.groupBoxBb.Controls.Add(Me.ekTextBox)
-        Me.groupBoxBb.Controls.Add(Me.bt2Button)
-        Me.groupBoxBb.Controls.Add(Me.Label8)
-        Me.groupBoxBb.Controls.Add(Me.kmc)
-        Me.groupBoxBb.Controls.Add(Me.cbglzh)
-        Me.groupBoxBb.Controls.Add(Me.exlzkButton)
-        Me.groupBoxBb.Location = New System.Drawing.Point(8, 282)
-        Me.groupBoxBb.Name = "groupBoxBb"
-        Me.groupBoxBb.Size = New System.Drawing.Size(584, 80)
-        Me.groupBoxBb.TabIndex = 20
-        Me.groupBoxBb.TabStop = False
-        Me.groupBoxBb.Text = "EXCEL单价库表转苹果rpk库"
+        Me.exlzkGroupBox.Controls.Add(Me.ekTextBox)
+        Me.exlzkGroupBox.Controls.Add(Me.bt2Button)
+        Me.exlzkGroupBox.Controls.Add(Me.Label8)
+        Me.exlzkGroupBox.Controls.Add(Me.kmc)
+        Me.exlzkGroupBox.Controls.Add(Me.cbglzh)
+        Me.exlzkGroupBox.Controls.Add(Me.exlzkButton)
+        Me.exlzkGroupBox.Location = New System.Drawing.Point(8, 282)
+        Me.exlzkGroupBox.Name = "exlzkGroupBox"
+        Me.exlzkGroupBox.Size = New System.Drawing.Size(584, 80)
+        Me.exlzkGroupBox.TabIndex = 20
+        Me.exlzkGroupBox.TabStop = False
+        Me.exlzkGroupBox.Text = "EXCEL单价库表转苹果rpk库"
         '
         'ekTextBox
         '
@@ -303,20 +303,20 @@ Partial Class Form1
         Me.exlzkButton.Text = "转换"
         Me.exlzkButton.UseVisualStyleBackColor = True
         '
-        'groupBoxAa
+        'kzexlGroupBox
         '
-        Me.groupBoxAa.Controls.Add(Me.keTextBox)
-        Me.groupBoxAa.Controls.Add(Me.bt1Button)
-        Me.groupBoxAa.Controls.Add(Me.RadioOption1)
-        Me.groupBoxAa.Controls.Add(Me.cblrl)
-        Me.groupBoxAa.Controls.Add(Me.xslrl)
-        Me.groupBoxAa.Controls.Add(Me.kzexlButton)
-        Me.groupBoxAa.Location = New System.Drawing.Point(8, 368)
-        Me.groupBoxAa.Name = "groupBoxAa"
-        Me.groupBoxAa.Size = New System.Drawing.Size(584, 80)
-        Me.groupBoxAa.TabIndex = 27
-        Me.groupBoxAa.TabStop = False
-        Me.groupBoxAa.Text = "红苹果单价库（.rpk）转化为EXCEL单价库表"
+        Me.kzexlGroupBox.Controls.Add(Me.keTextBox)
+        Me.kzexlGroupBox.Controls.Add(Me.bt1Button)
+        Me.kzexlGroupBox.Controls.Add(Me.OriginalPriceRadioButton)
+        Me.kzexlGroupBox.Controls.Add(Me.cblrl)
+        Me.kzexlGroupBox.Controls.Add(Me.xslrl)
+        Me.kzexlGroupBox.Controls.Add(Me.kzexlButton)
+        Me.kzexlGroupBox.Location = New System.Drawing.Point(8, 368)
+        Me.kzexlGroupBox.Name = "kzexlGroupBox"
+        Me.kzexlGroupBox.Size = New System.Drawing.Size(584, 80)
+        Me.kzexlGroupBox.TabIndex = 27
+        Me.kzexlGroupBox.TabStop = False
+        Me.kzexlGroupBox.Text = "红苹果单价库（.rpk）转化为EXCEL单价库表"
         '
         'keTextBox
         '
@@ -334,16 +334,16 @@ Partial Class Form1
         Me.bt1Button.Text = "浏览..."
         Me.bt1Button.UseVisualStyleBackColor = True
         '
-        'RadioOption1
+        'OriginalPriceRadioButton
         '
-        Me.RadioOption1.AutoSize = True
-        Me.RadioOption1.Location = New System.Drawing.Point(12, 50)
-        Me.RadioOption1.Name = "RadioOption1"
-        Me.RadioOption1.Size = New System.Drawing.Size(47, 16)
-        Me.RadioOption1.TabIndex = 30
-        Me.RadioOption1.Text = "原价"
-        Me.RadioOption1.Checked = True
-        Me.RadioOption1.UseVisualStyleBackColor = True
+        Me.OriginalPriceRadioButton.AutoSize = True
+        Me.OriginalPriceRadioButton.Location = New System.Drawing.Point(12, 50)
+        Me.OriginalPriceRadioButton.Name = "OriginalPriceRadioButton"
+        Me.OriginalPriceRadioButton.Size = New System.Drawing.Size(47, 16)
+        Me.OriginalPriceRadioButton.TabIndex = 30
+        Me.OriginalPriceRadioButton.Text = "原价"
+        Me.OriginalPriceRadioButton.Checked = True
+        Me.OriginalPriceRadioButton.UseVisualStyleBackColor = True
         '
         'cblrl
         '
@@ -379,14 +379,14 @@ Partial Class Form1
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(600, 456)
-        Me.Controls.Add(Me.groupBoxAa)
-        Me.Controls.Add(Me.groupBoxBb)
+        Me.Controls.Add(Me.kzexlGroupBox)
+        Me.Controls.Add(Me.exlzkGroupBox)
         Me.Controls.Add(Me.GroupBox5)
         Me.Controls.Add(Me.GroupBox2)
-        Me.Controls.Add(Me.ThirdOptionCheckBox)
-        Me.Controls.Add(Me.ItemCheckBox)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.zcflCheckBox)
+        Me.Controls.Add(Me.qddCheckBox)
+        Me.Controls.Add(Me.HelpFileButton)
+        Me.Controls.Add(Me.BackupButton)
         Me.Controls.Add(Me.cbfxButton)
         Me.Controls.Add(Me.GroupBox1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
@@ -400,10 +400,10 @@ Partial Class Form1
         Me.GroupBox2.PerformLayout()
         Me.GroupBox5.ResumeLayout(False)
         Me.GroupBox5.PerformLayout()
-        Me.groupBoxBb.ResumeLayout(False)
-        Me.groupBoxBb.PerformLayout()
-        Me.groupBoxAa.ResumeLayout(False)
-        Me.groupBoxAa.PerformLayout()
+        Me.exlzkGroupBox.ResumeLayout(False)
+        Me.exlzkGroupBox.PerformLayout()
+        Me.kzexlGroupBox.ResumeLayout(False)
+        Me.kzexlGroupBox.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -417,13 +417,13 @@ Partial Class Form1
     Friend WithEvents cblrl As System.Windows.Forms.RadioButton
     Friend WithEvents xslrl As System.Windows.Forms.RadioButton
 
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents BackupButton As System.Windows.Forms.Button
     Friend WithEvents ExtraCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents FirstActionButton As System.Windows.Forms.Button
+    Friend WithEvents LibraryFolderButton As System.Windows.Forms.Button
     Friend WithEvents SecondActionButton As System.Windows.Forms.Button
     Friend WithEvents RadioOption3 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioOption2 As System.Windows.Forms.RadioButton
-    Friend WithEvents RadioOption1 As System.Windows.Forms.RadioButton
+    Friend WithEvents OriginalPriceRadioButton As System.Windows.Forms.RadioButton
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents ValueTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ThirdActionButton As System.Windows.Forms.Button
@@ -448,6 +448,6 @@ Partial Class Form1
     Friend WithEvents SecondTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SeventhActionButton As System.Windows.Forms.Button
     Friend WithEvents MainGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents ThirdOptionCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents zcflCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

@@ -43,7 +43,7 @@ Partial Public Class Form1
                             workbook = ApplicationEx.Workbooks.Open(daima)
                             y2 = 2
                             si = 0
-                            groupBoxBb.Text = "EXCEL转苹果库     " & CStr(si) & "%"
+                            exlzkGroupBox.Text = "EXCEL转苹果库     " & CStr(si) & "%"
                             ' Progress step per item sheet, leaving one sheet for 综合取费. For example, 5
                             ' sheets give Fix(98 / 4) = 24 per sheet, and a single sheet 98. 100% is set
                             ' only after saving.
@@ -132,7 +132,7 @@ Partial Public Class Form1
                                     ' The next sheet starts again at row 2.
                                     y2 = 2
                                     si = si + sj
-                                    groupBoxBb.Text = "EXCEL转苹果库     " & CStr(si) & "%"
+                                    exlzkGroupBox.Text = "EXCEL转苹果库     " & CStr(si) & "%"
                                     xdd.AppendChild(xel)
                                 Else
                                     worksheet = workbook.Sheets("综合取费")
@@ -159,8 +159,8 @@ Partial Public Class Form1
                             Next
                             ' Nothing is saved unless every sheet was processed without an exception.
                             xd.Save(mulu & System.IO.Path.GetFileNameWithoutExtension(daima) & ".rpk")
-                            groupBoxBb.Text = "EXCEL转苹果库     " & "100%"
-                            groupBoxBb.Text = "EXCEL转苹果库"
+                            exlzkGroupBox.Text = "EXCEL转苹果库     " & "100%"
+                            exlzkGroupBox.Text = "EXCEL转苹果库"
                             workbook.Close()
                             workbook.Dispose()
                         Finally
@@ -174,7 +174,7 @@ Partial Public Class Form1
             MsgBox(ex.Message)
         Finally
             ' Runs on success, on error and on invalid input.
-            groupBoxBb.Text = "EXCEL单价库表转苹果rpk库"
+            exlzkGroupBox.Text = "EXCEL单价库表转苹果rpk库"
         End Try
     End Sub
 End Class

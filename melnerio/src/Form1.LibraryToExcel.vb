@@ -22,7 +22,7 @@ Partial Public Class Form1
                 Dim mappkuDoc As New XmlDocument
                 xtab.lodx(mappkuDoc, f)
                 Dim nu As Integer = 0
-                groupBoxAa.Text = "苹果库转EXCEL     " & nu.ToString & "%"
+                kzexlGroupBox.Text = "苹果库转EXCEL     " & nu.ToString & "%"
                 Dim exApp As New NetOffice.ExcelApi.Application
                 Try
                     exApp.Visible = True
@@ -111,7 +111,7 @@ Partial Public Class Form1
 
                                 ' Each category adds 7 to the shown percentage.
                                 nu += 7
-                                groupBoxAa.Text = "苹果库转EXCEL     " & nu.ToString & "%"
+                                kzexlGroupBox.Text = "苹果库转EXCEL     " & nu.ToString & "%"
                             Else
                                 ' Fee items fill the template's existing sheet rather than a
                                 ' new one.
@@ -136,8 +136,8 @@ Partial Public Class Form1
                                 xligbp.Cells.Range("A" & 2 & ":A" & (nodeCount + 1)).MergeCells = True
                             End If
                         Next
-                        groupBoxAa.Text = "苹果库转EXCEL     " & "100%"
-                        groupBoxAa.Text = "苹果库转EXCEL"
+                        kzexlGroupBox.Text = "苹果库转EXCEL     " & "100%"
+                        kzexlGroupBox.Text = "苹果库转EXCEL"
                         ' The template sheet is removed only after every category has been
                         ' copied from it. DisplayAlerts being False stops Excel from asking
                         ' for confirmation.
@@ -157,7 +157,7 @@ Partial Public Class Form1
             MsgBox(ex.Message)
         Finally
             ' The caption is restored whether the conversion succeeded or not.
-            groupBoxAa.Text = "红苹果单价库（.rpk）转化为EXCEL单价库表"
+            kzexlGroupBox.Text = "红苹果单价库（.rpk）转化为EXCEL单价库表"
         End Try
     End Sub
     Private Sub bt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt1Button.Click
@@ -191,7 +191,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstActionButton.Click
+    Private Sub LibraryFolderButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibraryFolderButton.Click
         Try
             System.Diagnostics.Process.Start(strfilepath & "库文件")
         Catch ex As Exception

@@ -66,16 +66,16 @@ Partial Public Class Form1
             ' Only the exact text "0" leaves the box unchecked. Any other value, including empty
             ' text, checks it.
             If keyss = "0" Then
-                Me.ThirdOptionCheckBox.Checked = False
+                Me.zcflCheckBox.Checked = False
             Else
-                Me.ThirdOptionCheckBox.Checked = True
+                Me.zcflCheckBox.Checked = True
             End If
 
             ' Same rule as above, applied to the qdd setting.
             If qddz = "0" Then
-                Me.ItemCheckBox.Checked = False
+                Me.qddCheckBox.Checked = False
             Else
-                Me.ItemCheckBox.Checked = True
+                Me.qddCheckBox.Checked = True
             End If
 
             ' Saved before the registry scan, so the fallback library path is kept even if the

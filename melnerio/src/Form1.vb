@@ -16,7 +16,7 @@ Partial Public Class Form1
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents htscButton As System.Windows.Forms.Button
     Friend WithEvents cbfxButton As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents HelpFileButton As System.Windows.Forms.Button
     Friend WithEvents ysxgButton As System.Windows.Forms.Button
     Friend WithEvents gsmcTextBox As System.Windows.Forms.TextBox
     Friend WithEvents xgButton As System.Windows.Forms.Button
@@ -31,8 +31,8 @@ Partial Public Class Form1
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents exlzkButton As System.Windows.Forms.Button
     Friend WithEvents kzexlButton As System.Windows.Forms.Button
-    Friend WithEvents groupBoxBb As System.Windows.Forms.GroupBox
-    Friend WithEvents groupBoxAa As System.Windows.Forms.GroupBox
+    Friend WithEvents exlzkGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents kzexlGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents keTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ekTextBox As System.Windows.Forms.TextBox
     Friend WithEvents bt2Button As System.Windows.Forms.Button
@@ -40,7 +40,7 @@ Partial Public Class Form1
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
-    Friend WithEvents ItemCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents qddCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents Label4 As System.Windows.Forms.Label
 
     ''' <summary>

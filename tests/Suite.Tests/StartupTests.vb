@@ -15,7 +15,7 @@ Public Class StartupTests
         Dim form = Shown(New Form1())
         Assert.Equal("装修预算-启动程序", form.Text)
         Assert.Equal({"装修预算", "XXX装饰工程有限公司", Library}, {form.rjbtTextBox.Text, form.gsmcTextBox.Text, form.dekComboBox.Text})
-        Assert.Equal({True, False}, {form.ItemCheckBox.Checked, form.ThirdOptionCheckBox.Checked})
+        Assert.Equal({True, False}, {form.qddCheckBox.Checked, form.zcflCheckBox.Checked})
         Assert.Equal({"AutoCAD 2020-中文版(Simplified Chinese)"}, form.cbleixing.Items.Cast(Of String)())
         Assert.Equal(0, form.cbleixing.SelectedIndex)
         Assert.Equal(Path.Combine(Folder, "acad") & "\acad.exe", form.FileList(0))
@@ -59,7 +59,7 @@ Public Class StartupTests
         If Elsewhere(Me) Then Return
         RegisterAcad()
         Dim chosen = NewFolder()
-        Click(Shown(New Form1()).Button1, chosen)
+        Click(Shown(New Form1()).BackupButton, chosen)
         Dim backup = Path.Combine(chosen, "红苹果模板备份")
         For Each copied In {"苹果词库", "图库管理", "图框"}
             Assert.True(Directory.Exists(Path.Combine(backup, copied)), copied)
@@ -70,7 +70,7 @@ Public Class StartupTests
         Next
         ' A file missing from the install folder stops the backup with a message.
         File.Delete(Path.Combine(Folder, "applekjj.xml"))
-        Assert.Single(Click(Shown(New Form1()).Button1, NewFolder()))
+        Assert.Single(Click(Shown(New Form1()).BackupButton, NewFolder()))
     End Sub
 
     <Fact>

@@ -93,7 +93,7 @@ Public Class WorkbookTests
         Assert.Equal(file, form.ekTextBox.Text)
         form.kmc.Text = "明远库"
         Click(form.exlzkButton)
-        Assert.Equal("EXCEL单价库表转苹果rpk库", form.groupBoxBb.Text)
+        Assert.Equal("EXCEL单价库表转苹果rpk库", form.exlzkGroupBox.Text)
         Dim library = XElement.Load(Path.ChangeExtension(file, ".rpk"))
         Assert.Equal("明远库", library.@name)
         Assert.Equal({"基础工程", "综合取费"}, library.Elements().Select(Function(sheet) sheet.Name.LocalName))
@@ -143,7 +143,7 @@ Public Class WorkbookTests
         Click(form.bt1Button, library)
         Assert.Equal(library, form.keTextBox.Text)
         Click(form.kzexlButton)
-        Assert.Equal("红苹果单价库（.rpk）转化为EXCEL单价库表", form.groupBoxAa.Text)
+        Assert.Equal("红苹果单价库（.rpk）转化为EXCEL单价库表", form.kzexlGroupBox.Text)
         Dim book = ReadBook(Path.ChangeExtension(library, ".xls"))
         ' Each new sheet goes before the one added last, as in Excel, and the fee sheet stays last.
         Assert.Equal({"主材", "基础工程", "综合取费"}, Enumerable.Range(0, book.NumberOfSheets).Select(Function(i) book.GetSheetName(i)))
