@@ -7,8 +7,7 @@ Imports NetOffice.WordApi.Enums
 ''' </summary>
 Public Class jzhtsc
     ''' <summary>
-    ''' This one Excel instance is used only by excelvalue. qd_Click declares a local excelapp for
-    ''' Word, which hides this field inside that method.
+    ''' This one Excel instance is used only by excelvalue.
     ''' </summary>
     Dim excelapp As New NetOffice.ExcelApi.Application
     ''' <summary>
@@ -169,7 +168,7 @@ Public Class jzhtsc
 
     Private Sub jzhtsc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Dim path, gszh As String, ysms, FILENAMEA, filenameb, filenamec As String
+            Dim path, gszh As String, ysms, sYear, sMonth, sDay As String
             path = System.Windows.Forms.Application.StartupPath
             If Microsoft.VisualBasic.Right(path, 1) <> "\" Then
                 path = path & "\"
@@ -196,13 +195,13 @@ Public Class jzhtsc
 
             gszh = ""
 
-            FILENAMEA = Today.Year
-            yy.Text = FILENAMEA
+            sYear = Today.Year
+            yy.Text = sYear
 
-            filenameb = Today.Month
-            mm.Text = filenameb
-            filenamec = Today.Day
-            dd.Text = filenamec
+            sMonth = Today.Month
+            mm.Text = sMonth
+            sDay = Today.Day
+            dd.Text = sDay
 
             If Not System.IO.File.Exists(path & "appleys.ini") Then
                 System.IO.File.Create(path & "appleys.ini").Close()
@@ -214,13 +213,13 @@ Public Class jzhtsc
 
             ' The month is padded only after mm.Text is set, so the combo keeps its unpadded item
             ' value.
-            If Len(filenameb) < 2 Then
-                filenameb = "0" & filenameb
+            If Len(sMonth) < 2 Then
+                sMonth = "0" & sMonth
             End If
 
             ' Only the month is padded: month 3 with day 5 appends "035", and with day 15 appends
             ' "0315".
-            htbh.Text = "HT" & Microsoft.VisualBasic.Right(FILENAMEA, 2) & filenameb & filenamec
+            htbh.Text = "HT" & Microsoft.VisualBasic.Right(sYear, 2) & sMonth & sDay
 
             ' Each line reads "percent#description". StreamReader follows the byte-order mark that
             ' bc_Click writes, so the file reads as BigEndianUnicode despite the Default argument.
@@ -390,21 +389,21 @@ Public Class jzhtsc
                     Exit Sub
                 End If
                 ' Word is made visible and stays open after saving; nothing here closes it.
-                Dim excelapp As New NetOffice.WordApi.Application  '定义应用变量
-                If excelapp = Nothing Then
+                Dim wordapp As New NetOffice.WordApi.Application  '定义应用变量
+                If wordapp = Nothing Then
                     MsgBox("没有EXCEL被安装，请安装EXCEL程序！", MsgBoxStyle.OkOnly, "警告")
                     Exit Sub
                 End If
-                excelapp.Visible = True
+                wordapp.Visible = True
 
 
-                Dim ExcelBook As Document = excelapp.Documents.Open(path & "合同模板.doc")
-                excelapp.ActiveWindow.WindowState = NetOffice.WordApi.Enums.WdWindowState.wdWindowStateMaximize
+                Dim WordDoc As Document = wordapp.Documents.Open(path & "合同模板.doc")
+                wordapp.ActiveWindow.WindowState = NetOffice.WordApi.Enums.WdWindowState.wdWindowStateMaximize
 
 
                 ' These settings persist on the Find object, so every search below is whole-word
                 ' and case-insensitive.
-                With excelapp.Selection.Find
+                With wordapp.Selection.Find
                     .ClearFormatting()
                     .MatchWholeWord = True
                     .MatchCase = False
@@ -415,23 +414,23 @@ Public Class jzhtsc
                 ' any order. Only the first occurrence of each marker is replaced. Every marker
                 ' must be present: a failed search leaves the previous replacement selected, and
                 ' the next assignment overwrites it.
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("!#$%@@@#$!@##$$$$$")
-                excelapp.Selection.Text = gsmc.Text
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("####$%$$#!#@@!!!%$!@#$$")
-                excelapp.Selection.Text = gzmc.Text
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("%%%$$$#@!@%%")
-                excelapp.Selection.Text = khxm.Text
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("#$!@#$!@@@@%%%")
-                excelapp.Selection.Text = gcdz.Text
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("@#$%!!@#$%%!!$@#$%!@#")
-                excelapp.Selection.Text = CChinese(ysze.Text) & "圆整(￥" & ysze.Text & ")"
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("%$$$##!")
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("!#$%@@@#$!@##$$$$$")
+                wordapp.Selection.Text = gsmc.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("####$%$$#!#@@!!!%$!@#$$")
+                wordapp.Selection.Text = gzmc.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("%%%$$$#@!@%%")
+                wordapp.Selection.Text = khxm.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("#$!@#$!@@@@%%%")
+                wordapp.Selection.Text = gcdz.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("@#$%!!@#$%%!!$@#$%!@#")
+                wordapp.Selection.Text = CChinese(ysze.Text) & "圆整(￥" & ysze.Text & ")"
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("%$$$##!")
                 Dim i3 As Integer = 0, fkbl As String, zje As Integer
                 proarr = ""
                 fkbl = fkjddwg.Item("m2", i3).Value '百分比
@@ -443,24 +442,24 @@ Public Class jzhtsc
 
                     fkbl = fkjddwg.Item("m2", i3).Value
                 Loop
-                excelapp.Selection.Text = proarr
+                wordapp.Selection.Text = proarr
 
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("!!!@!!#")
-                excelapp.Selection.Text = htbh.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("!!!@!!#")
+                wordapp.Selection.Text = htbh.Text
 
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("#$%!")
-                excelapp.Selection.Text = gqts.Value.ToString
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("!$$+")
-                excelapp.Selection.Text = yy.Text
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("!%$")
-                excelapp.Selection.Text = mm.Text
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("$$%")
-                excelapp.Selection.Text = dd.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("#$%!")
+                wordapp.Selection.Text = gqts.Value.ToString
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("!$$+")
+                wordapp.Selection.Text = yy.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("!%$")
+                wordapp.Selection.Text = mm.Text
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("$$%")
+                wordapp.Selection.Text = dd.Text
                 Dim startDate As System.DateTime
                 Dim endDate As System.DateTime
                 Dim sDate As String = yy.Text & "/" & mm.Text & "/" & dd.Text
@@ -472,29 +471,29 @@ Public Class jzhtsc
                 endDate = startDate.AddDays(Val(gqts.Value))
 
 
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("!@+$")
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("!@+$")
                 ' The end date is the start plus gqts days; for example, the 20th plus 15 days in
                 ' a 31-day month is the 4th of the next month.
-                excelapp.Selection.Text = endDate.Year.ToString
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("@+-")
-                excelapp.Selection.Text = endDate.Month.ToString
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
-                excelapp.Selection.Find.Execute("%%/")
-                excelapp.Selection.Text = endDate.Day.ToString
-                excelapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Text = endDate.Year.ToString
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("@+-")
+                wordapp.Selection.Text = endDate.Month.ToString
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
+                wordapp.Selection.Find.Execute("%%/")
+                wordapp.Selection.Text = endDate.Day.ToString
+                wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
 
                 ' The header marker is only found from the header pane, and the main view must be
                 ' restored before saving.
-                excelapp.ActiveWindow.ActivePane.View.SeekView =
+                wordapp.ActiveWindow.ActivePane.View.SeekView =
                        NetOffice.WordApi.Enums.WdSeekView.wdSeekCurrentPageHeader
-                excelapp.Selection.Find.Execute("XXXXX装饰设计有限公司")
-                excelapp.Selection.Text = ym.Text
-                excelapp.ActiveWindow.ActivePane.View.SeekView =
+                wordapp.Selection.Find.Execute("XXXXX装饰设计有限公司")
+                wordapp.Selection.Text = ym.Text
+                wordapp.ActiveWindow.ActivePane.View.SeekView =
                        NetOffice.WordApi.Enums.WdSeekView.wdSeekMainDocument
 
-                ExcelBook.SaveAs(htbclj.Text)
+                WordDoc.SaveAs(htbclj.Text)
 
             Else
 
