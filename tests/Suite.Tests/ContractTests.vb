@@ -1,6 +1,6 @@
 Imports talreren
 
-''' <summary>The contract generator's jobs, T1 to T10 of JOBS.md but T8, and the rules they rest on.</summary>
+''' <summary>The contract generator's jobs and the rules they rest on.</summary>
 Public Class ContractTests
     Private Const Warning = "付款比例总和不为100%，请确认数据的正确性!"
 

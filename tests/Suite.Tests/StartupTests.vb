@@ -1,6 +1,6 @@
 Imports melnerio
 
-''' <summary>The start-up window's jobs M1, M2, M5, M6, M7 and M11 of JOBS.md, its public calls, and their rules.</summary>
+''' <summary>The start-up window's jobs apart from the workbook ones (WorkbookTests), its public calls, and their rules.</summary>
 Public Class StartupTests
     Private Shared ReadOnly Library As String = Folder & "\库文件\红苹果通用库.rpk"
 

@@ -1,7 +1,7 @@
 Imports melnerio
 Imports NPOI.SS.UserModel
 
-''' <summary>The start-up window's workbook jobs, M3, M8 and M9 of JOBS.md, and the rules they rest on.</summary>
+''' <summary>The start-up window's workbook jobs and the rules they rest on.</summary>
 Public Class WorkbookTests
     ''' <summary>A price workbook as a user keeps one: item sheets with each group merged down column A, then the fee sheet, or that first.</summary>
     Private Shared Function PriceWorkbook(Optional ByVal cost As Double = 9, Optional ByVal feesFirst As Boolean = False) As String
