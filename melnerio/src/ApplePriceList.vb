@@ -61,8 +61,8 @@ Public Class ApplePriceList
         For i As Integer = 0 To nodlst.Length - 1
             ' Each entry splits on spaces: "price 12" becomes <price>12</price>. Words after a
             ' second space are dropped, and an entry with no space throws.
-            nodelist = (Split(nodlst(i), " "))
-            xmlelmt = CType(XmlDoc.CreateElement(nodelist(0)), Xml.XmlElement)
+            nodelist = Split(nodlst(i), " ")
+            xmlelmt = XmlDoc.CreateElement(nodelist(0))
             xmlelmt.InnerText = nodelist(1)
             XmlSelectSingleNode.AppendChild(xmlelmt)
         Next

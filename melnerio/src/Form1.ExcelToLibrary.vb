@@ -68,7 +68,7 @@ Partial Public Class Form1
                                             Dim cl As String
                                             Dim fl As String
                                             Dim rgg() As String
-                                            Dim asd() As String
+                                            Dim cll() As String
                                             Dim fll() As String
                                             Dim rgcb As String
                                             Dim clcb As String
@@ -85,12 +85,12 @@ Partial Public Class Form1
                                             cl = worksheet.Cells(y2, 7).Value
                                             fl = worksheet.Cells(y2, 8).Value
                                             rgg = Split(rg, ".")
-                                            asd = Split(cl, ".")
+                                            cll = Split(cl, ".")
                                             fll = Split(fl, ".")
                                             ' "12.3456" has four decimals and becomes "12.35". "12.3"
                                             ' and "12" are kept as written.
                                             If rgg.Length = 2 AndAlso rgg(1).Length > 2 Then rg = Format(Val(rg), "0.00")
-                                            If asd.Length = 2 AndAlso asd(1).Length > 2 Then cl = Format(Val(cl), "0.00")
+                                            If cll.Length = 2 AndAlso cll(1).Length > 2 Then cl = Format(Val(cl), "0.00")
                                             If fll.Length = 2 AndAlso fll(1).Length > 2 Then fl = Format(Val(fl), "0.00")
                                             xitem.SetAttribute("rg", rg)
                                             xitem.SetAttribute("cl", cl)

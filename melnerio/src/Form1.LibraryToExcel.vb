@@ -161,7 +161,6 @@ Partial Public Class Form1
         End Try
     End Sub
     Private Sub bt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt1Button.Click
-        Dim filepath As String = ""
         Try
             OpenFileDialog1.InitialDirectory = "D:\"
             OpenFileDialog1.Filter = "rpk files (*.rpk)|*.rpk"
@@ -170,14 +169,12 @@ Partial Public Class Form1
             OpenFileDialog1.Multiselect = True
             OpenFileDialog1.FileName = ""
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim goodPath As String = OpenFileDialog1.FileName
-                keTextBox.Text = goodPath
+                keTextBox.Text = OpenFileDialog1.FileName
             End If
         Catch ex As Exception
         End Try
     End Sub
     Private Sub bt2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt2Button.Click
-        Dim filepath As String = ""
         Try
             OpenFileDialog1.InitialDirectory = "D:\"
             OpenFileDialog1.Filter = "Excel files (*.xls;*.xlsx)|*.xls;*.xlsx"
@@ -185,8 +182,7 @@ Partial Public Class Form1
             OpenFileDialog1.Multiselect = True
             OpenFileDialog1.FileName = ""
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim goodPath As String = OpenFileDialog1.FileName
-                ekTextBox.Text = goodPath
+                ekTextBox.Text = OpenFileDialog1.FileName
             End If
         Catch ex As Exception
         End Try

@@ -52,8 +52,7 @@ Partial Public Class Form1
             ' Removes the "编制单位:" label so only the unit name remains in the text box.
             Me.gsmcTextBox.Text = Replace(jxig, "编制单位:", "")
 
-            Dim qdlx, qdzc As Integer
-            qdlx = 0
+            Dim qdzc As Integer
             qdzc = 0
 
             Dim key, keyd As Microsoft.Win32.RegistryKey

@@ -20,14 +20,12 @@ Partial Public Class Form1
             Dim fe As String
             Dim ws, wsc, ws_jc, ws_zc As Worksheet
             Dim ea As XmlNodeList
-            Dim em As String
             Dim bdgc As XmlElement
             Dim hg As String
             Dim bl As String
             Dim xmythfz As XmlNode
             Dim zre As String
             Dim mys As Double
-            Dim gcrg As XmlDocument
             Dim ek() As String
             Dim zx As String
             Dim xn As XmlNode
@@ -221,7 +219,6 @@ Partial Public Class Form1
                 Next
                 a = 30
                 Me.cbfxButton.Text = "导EXCEL   " & a & "%"
-                gcrg = New XmlDocument
                 Using excelApp As NetOffice.ExcelApi.Application = New NetOffice.ExcelApi.Application()
 
                     fe = fu & Path.GetFileNameWithoutExtension(f) & "-利润分析表.xls"
@@ -250,7 +247,6 @@ Partial Public Class Form1
                         ' element drops out of the next selection. The loop ends only when every
                         ' element has been stripped.
                         ea = appcb.SelectNodes("*[@b10]")
-                        em = "0"
                         Do While ea.Count > 0
                             bdgc = ea(0)
                             syf = bdgc.Attributes("b10").InnerText

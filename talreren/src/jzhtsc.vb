@@ -168,14 +168,11 @@ Public Class jzhtsc
 
     Private Sub jzhtsc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Dim path, gszh As String, ysms, sYear, sMonth, sDay As String
+            Dim path As String, ysms, sYear, sMonth, sDay As String
             path = System.Windows.Forms.Application.StartupPath
             If Microsoft.VisualBasic.Right(path, 1) <> "\" Then
                 path = path & "\"
             End If
-
-            Dim xmlstart As Xml.XmlDocument
-            xmlstart = New Xml.XmlDocument '创度XML文档
 
             Dim xmlstart2 As Xml.XmlDocument
             xmlstart2 = New Xml.XmlDocument '创度XML文档
@@ -192,8 +189,6 @@ Public Class jzhtsc
             End Try
 
             Me.Text = xmlstart2.SelectSingleNode("applestart/zjmxx").InnerText & "-合同生成工具"
-
-            gszh = ""
 
             sYear = Today.Year
             yy.Text = sYear
@@ -301,7 +296,7 @@ Public Class jzhtsc
         Try
             ' A zero or non-numeric total sets every listed stage to 0 and 零.
             If Val(ysze.Text) = 0 Then
-                Dim i3 As Integer = 0, fkbl As String, zje As Integer
+                Dim i3 As Integer = 0, fkbl As String
                 fkbl = fkjddwg.Item("m2", i3).Value
                 Do While StrComp(fkbl, "") <> 0
                     fkjddwg.Item("m4", i3).Value = "0"
@@ -310,7 +305,7 @@ Public Class jzhtsc
                     fkbl = fkjddwg.Item("m2", i3).Value
                 Loop
             Else
-                Dim a As Decimal = 0, b As Integer = 0, c As Integer = 0, fkbl As String, zje As Integer
+                Dim a As Decimal = 0, b As Integer = 0, c As Integer = 0, fkbl As String
                 Dim i2 As Integer
                 ' Count - 2 skips the grid's trailing new-row placeholder. A blank percentage
                 ' counts as 0%.
@@ -342,7 +337,6 @@ Public Class jzhtsc
     End Sub
 
     Private Sub htbc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles htbc.Click
-        Dim filex1 As String = ""
 
         SaveFileDialog1.Filter = "Word documents(*.doc)|*.doc"
         Try
@@ -372,8 +366,7 @@ Public Class jzhtsc
     End Function
     Private Sub qd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles qd.Click
 
-        Dim filex1 As String = ""
-        Dim proarr As String, dateoutoc As String
+        Dim proarr As String
         Dim isp As Boolean
         Dim path As String = System.Windows.Forms.Application.StartupPath
         If Microsoft.VisualBasic.Right(path, 1) <> "\" Then
@@ -431,7 +424,7 @@ Public Class jzhtsc
                 wordapp.Selection.Text = CChinese(ysze.Text) & "圆整(￥" & ysze.Text & ")"
                 wordapp.Selection.Find.Wrap = NetOffice.WordApi.Enums.WdFindWrap.wdFindContinue
                 wordapp.Selection.Find.Execute("%$$$##!")
-                Dim i3 As Integer = 0, fkbl As String, zje As Integer
+                Dim i3 As Integer = 0, fkbl As String
                 proarr = ""
                 fkbl = fkjddwg.Item("m2", i3).Value '百分比
                 ' The clause stops at the first blank percentage, the same rule bc_Click uses.
@@ -560,7 +553,7 @@ Public Class jzhtsc
     Private Sub sx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sx.Click
         Try
 
-            Dim a As Decimal = 0, b As Integer = 0, c As Integer = 0, fkbl As String, zje As Integer
+            Dim a As Decimal = 0, b As Integer = 0, c As Integer = 0, fkbl As String
             Dim i2 As Integer
             For i2 = 0 To fkjddwg.Rows.Count - 2
                 fkbl = fkjddwg.Item("m2", i2).Value
