@@ -397,13 +397,13 @@ Partial Class LauncherForm
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(LauncherForm))
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.tx = New System.Windows.Forms.ComboBox()
-        Me.LaunchButton = New System.Windows.Forms.Button()
+        Me.ClearButton = New System.Windows.Forms.Button()
         Me.NavTree = New System.Windows.Forms.TreeView()
         Me.gp = New System.Windows.Forms.GroupBox()
         Me.dwt = New System.Windows.Forms.DataGridView()
         Me.NameColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.PathColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.RunColumn = New System.Windows.Forms.DataGridViewButtonColumn()
+        Me.SizeColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.DownloadColumn = New System.Windows.Forms.DataGridViewButtonColumn()
         Me.IconList = New System.Windows.Forms.ImageList(Me.components)
         Me.GroupBox1.SuspendLayout()
         Me.gp.SuspendLayout()
@@ -413,7 +413,7 @@ Partial Class LauncherForm
         'GroupBox1
         '
         Me.GroupBox1.Controls.Add(Me.tx)
-        Me.GroupBox1.Controls.Add(Me.LaunchButton)
+        Me.GroupBox1.Controls.Add(Me.ClearButton)
         Me.GroupBox1.Controls.Add(Me.NavTree)
         Me.GroupBox1.Location = New System.Drawing.Point(11, 7)
         Me.GroupBox1.Name = "GroupBox1"
@@ -432,15 +432,15 @@ Partial Class LauncherForm
         Me.tx.Size = New System.Drawing.Size(237, 23)
         Me.tx.TabIndex = 4
         '
-        'LaunchButton
+        'ClearButton
         '
-        Me.LaunchButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.LaunchButton.Location = New System.Drawing.Point(250, 20)
-        Me.LaunchButton.Name = "qk"
-        Me.LaunchButton.Size = New System.Drawing.Size(64, 28)
-        Me.LaunchButton.TabIndex = 3
-        Me.LaunchButton.Text = "清空"
-        Me.LaunchButton.UseVisualStyleBackColor = True
+        Me.ClearButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ClearButton.Location = New System.Drawing.Point(250, 20)
+        Me.ClearButton.Name = "qk"
+        Me.ClearButton.Size = New System.Drawing.Size(64, 28)
+        Me.ClearButton.TabIndex = 3
+        Me.ClearButton.Text = "清空"
+        Me.ClearButton.UseVisualStyleBackColor = True
         '
         'NavTree
         '
@@ -1216,7 +1216,7 @@ Partial Class LauncherForm
         DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.dwt.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
         Me.dwt.ColumnHeadersHeight = 20
-        Me.dwt.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.NameColumn, Me.PathColumn, Me.RunColumn})
+        Me.dwt.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.NameColumn, Me.SizeColumn, Me.DownloadColumn})
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle2.BackColor = System.Drawing.Color.White
         DataGridViewCellStyle2.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
@@ -1259,30 +1259,30 @@ Partial Class LauncherForm
         Me.NameColumn.ReadOnly = True
         Me.NameColumn.Width = 230
         '
-        'PathColumn
+        'SizeColumn
         '
-        Me.PathColumn.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
+        Me.SizeColumn.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
         DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle5.NullValue = Nothing
-        Me.PathColumn.DefaultCellStyle = DataGridViewCellStyle5
-        Me.PathColumn.Frozen = True
-        Me.PathColumn.HeaderText = "文件大小(K)"
-        Me.PathColumn.Name = "d2"
-        Me.PathColumn.ReadOnly = True
-        Me.PathColumn.Width = 120
+        Me.SizeColumn.DefaultCellStyle = DataGridViewCellStyle5
+        Me.SizeColumn.Frozen = True
+        Me.SizeColumn.HeaderText = "文件大小(K)"
+        Me.SizeColumn.Name = "d2"
+        Me.SizeColumn.ReadOnly = True
+        Me.SizeColumn.Width = 120
         '
-        'RunColumn
+        'DownloadColumn
         '
         DataGridViewCellStyle6.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle6.ForeColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle6.NullValue = "↓下载"
-        Me.RunColumn.DefaultCellStyle = DataGridViewCellStyle6
-        Me.RunColumn.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.RunColumn.Frozen = True
-        Me.RunColumn.HeaderText = ""
-        Me.RunColumn.Name = "d3"
-        Me.RunColumn.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.RunColumn.ToolTipText = "点击下载！"
+        Me.DownloadColumn.DefaultCellStyle = DataGridViewCellStyle6
+        Me.DownloadColumn.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.DownloadColumn.Frozen = True
+        Me.DownloadColumn.HeaderText = ""
+        Me.DownloadColumn.Name = "d3"
+        Me.DownloadColumn.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DownloadColumn.ToolTipText = "点击下载！"
         '
         'IconList
         '
@@ -1312,12 +1312,12 @@ Partial Class LauncherForm
     End Sub
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents tx As System.Windows.Forms.ComboBox
-    Friend WithEvents LaunchButton As System.Windows.Forms.Button
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
     Friend WithEvents NavTree As System.Windows.Forms.TreeView
     Friend WithEvents gp As System.Windows.Forms.GroupBox
     Friend WithEvents dwt As System.Windows.Forms.DataGridView
     Friend WithEvents NameColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents PathColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents RunColumn As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents SizeColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DownloadColumn As System.Windows.Forms.DataGridViewButtonColumn
     Friend WithEvents IconList As System.Windows.Forms.ImageList
 End Class
